@@ -1,0 +1,49 @@
+Imports Microsoft.Win32
+
+Public Class Form1
+
+	Private Sub Form1_Load(sender As Object, e As EventArgs) Handles Me.Load
+		Try
+			IO.File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "\LanleVel\ProjectNotify\pnupdater.exe")
+		Catch
+		End Try
+		For Each Instance As Process In Process.GetProcessesByName("ProjectNotify")
+			Instance.Kill()
+			Instance.WaitForExit()
+		Next
+
+		Try
+			My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Classes\Installer\Products\AD6CE82DCD78BD340A516859707F3BB4\SourceList", "PackageName", "ProjectNotify.msi", RegistryValueKind.String)
+		Catch
+		End Try
+
+		BackgroundWorker1.RunWorkerAsync()
+	End Sub
+
+	Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+		Dim customerclient As System.Net.WebClient
+		Dim urlAddress As String = "http://www.lanlevel.example/downloads/software/ProjectNotify.msi"
+		Dim localFile As String = "ProjectNotify.msi"
+
+        If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\beta.test") Then
+            urlAddress = "http://www.lanlevel.example/downloads/software/Beta/ProjectNotify.msi"
+        End If
+
+        If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\betalocal.test") Then
+            urlAddress = "http://www.lanlevel.example/downloads/software/Beta/ProjectNotify.msi"
+        End If
+
+        customerclient = New System.Net.WebClient()
+        customerclient.DownloadFile(New Uri(urlAddress), IO.Path.GetTempPath() & "\" & localFile)
+        System.Windows.Forms.Application.DoEvents()
+	End Sub
+
+	Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+		Dim updateRealm As New Process()
+		updateRealm.StartInfo.FileName = "msiexec.exe"
+		updateRealm.StartInfo.Arguments = "/fvomus """ & IO.Path.GetTempPath() & "\ProjectNotify.msi"" REINSTALL=ALL REINSTALLMODE=vomus MSIENFORCEUPGRADECOMPONENTRULES=1"
+		updateRealm.Start()
+		updateRealm.Close()
+		System.Windows.Forms.Application.Exit()
+	End Sub
+End Class
