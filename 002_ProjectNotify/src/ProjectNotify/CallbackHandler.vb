@@ -112,7 +112,7 @@ Public Class CallbackHandler
                 Return
             End If
             Dim storeDS As New DataSet
-            storeDS.ReadXmlSchema(result_schema) 'note schema file as parameter
+            storeDS.ReadXmlSchema(New StringReader(result_schema))
             storeDS.ReadXml(New StringReader(result))
             frmMain.ReadStatus(storeDS.Tables(0))
         Catch ex As Exception
@@ -597,6 +597,7 @@ Public Class CallbackHandler
         If frmMain.InvokeRequired Then
             SafeBeginInvoke(AddressOf Logout)
         Else
+            isLoggedIn = False
             frmMain.ribLogin.Visible = True
             frmMain.ribLogout.Visible = False
             frmMain.ribPMAccess.Text = ""

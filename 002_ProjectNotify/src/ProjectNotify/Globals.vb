@@ -17,7 +17,7 @@ Module Globals
     Public clientlog As New DataTable
     Public images_path As String = PMPointer.GetPMFolder + "\Logos"
 
-    Public logger As Logger
+    Public logger As New Logger("Notify")
     Public ds As clsDataSet
     Public isBusy As Boolean
     Public myDownloadErrors As Integer

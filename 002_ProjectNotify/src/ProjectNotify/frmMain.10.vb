@@ -68,7 +68,9 @@ Partial Public Class frmMain
                     .Ordered = True
                 }
 
-                Dim binding = New WSDualHttpBinding(WSDualHttpSecurityMode.None) With {
+                ' Built inside a lambda, so that a runtime lacking a member of the binding (Mono has no
+                ' ReliableSession setter) fails here, inside the Try, not the whole method.
+                Dim binding = (Function() New WSDualHttpBinding(WSDualHttpSecurityMode.None) With {
                     .ClientBaseAddress = New Uri($"http://{My.Computer.Name}:{My.Settings.client_port}/clp/client"),
                     .MaxReceivedMessageSize = 2147483647, ' Maximum int value
                     .ReceiveTimeout = TimeSpan.FromMinutes(10), ' Long timeout for large categories
@@ -77,7 +79,7 @@ Partial Public Class frmMain
                     .CloseTimeout = TimeSpan.FromMinutes(1),
                     .ReaderQuotas = quotas,
                     .ReliableSession = session
-                }
+                })()
 
                 Dim address As New EndpointAddress($"http://{My.Settings.svr_address}:{My.Settings.svr_port}/clp/server")
 

@@ -445,12 +445,15 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub MainRibbonForm_Load(sender As Object, e As EventArgs) Handles Me.Load
+        UpdateApp()
         ' Runs before anything else reads My.Settings, so the values loaded below are the upgraded
         ' ones.
         UpgradeSettings()
 
         'Load Special Settings pieces
         LicenseAgreement()
+        ' A declined agreement has closed this form (Application.Exit); nothing more is loaded.
+        If IsDisposed Then Return
         InitializeSettings()
         LoadSettings()
         LoadRecentlyAdded()
@@ -465,6 +468,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub frmMain_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' Some runtimes still raise Shown for a form closed during Load.
+        If IsDisposed Then Return
         ' Lets the newly shown form paint before the GUI locks and the connection starts.
         Application.DoEvents()
 

@@ -523,9 +523,8 @@ Partial Public Class frmMain
         Dim _index As String = rowView.Row("ENT_NAME").ToString.Substring(0, 1)
 
         Dim _rows() As DataRow = ds.status.Select(String.Format("ENT_ID={0} AND CAT_ID={1}", _entid, _catid))
-        ' And binds tighter than Or, so this reads (Pressed And "Update Required") Or "New": a
-        ' "New" row maps to the "Installed" group even when grouping by installed is off.
-        If ribGroupByInstalled.Pressed And _status = "Update Required" Or _status = "New" Then
+        ' Only while grouping by installed do "Update Required" and "New" rows sit in "Installed".
+        If ribGroupByInstalled.Pressed And (_status = "Update Required" Or _status = "New") Then
             _index = "Installed"
         Else
             Dim dummy As Integer = Nothing

@@ -138,7 +138,6 @@ Partial Class frmServer
         '
         Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.Button1.BackColor = System.Drawing.Color.FromArgb(CType(CType(115, Byte), Integer), CType(CType(81, Byte), Integer), CType(CType(190, Byte), Integer))
-        Me.Button1.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Button1.FlatAppearance.BorderColor = System.Drawing.Color.FromArgb(CType(CType(115, Byte), Integer), CType(CType(81, Byte), Integer), CType(CType(190, Byte), Integer))
         Me.Button1.FlatAppearance.CheckedBackColor = System.Drawing.Color.FromArgb(CType(CType(115, Byte), Integer), CType(CType(81, Byte), Integer), CType(CType(190, Byte), Integer))
         Me.Button1.FlatAppearance.MouseDownBackColor = System.Drawing.Color.FromArgb(CType(CType(79, Byte), Integer), CType(CType(51, Byte), Integer), CType(CType(142, Byte), Integer))

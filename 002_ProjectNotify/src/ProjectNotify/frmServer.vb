@@ -13,8 +13,7 @@ Public Class frmServer
     End Sub
 
     ''' <summary>
-    ''' Button1 has DialogResult OK, so a modal dialog closes after this returns, even after the
-    ''' early return.
+    ''' The dialog stays open; only Save closes it with OK.
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim clientPort As Integer

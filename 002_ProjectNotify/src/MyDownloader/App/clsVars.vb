@@ -129,7 +129,7 @@ Public Class clsVars
             StdSvrMode = False
             Dim root As String = Path.GetPathRoot(pscat)
             Dim dryes As Boolean = False
-            If root.Substring(0, 2) = "\\" Then
+            If root.StartsWith("\\") Then
                 StdMode = False
                 ClientMode = False
                 SvrMode = False

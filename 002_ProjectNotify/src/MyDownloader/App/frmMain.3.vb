@@ -10,8 +10,6 @@ Namespace MyDownloader.App
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private Const WM_USER As Integer = &H400
-
     Public Function DLFiles(ByVal files As ArrayList) As Boolean
         Dim dlloc As String
         totaldls = 0
@@ -244,7 +242,7 @@ Partial Public Class frmMain
         ExitToolStripMenuItem1_Click(Nothing, Nothing)
     End Sub
 
-    Private Sub RefreshToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmsRefresh.Click
+    Private Sub RefreshToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles cmsRefresh.Click, mnuRefresh.Click
         frmPopup.Close()
         startpn()
     End Sub
@@ -447,7 +445,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub InportantInformationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles mnuRSS.Click
-
+        clsWeb.GetRSS()
     End Sub
 
     Public Shared Sub HideDLManager(ByVal showhide As Boolean)

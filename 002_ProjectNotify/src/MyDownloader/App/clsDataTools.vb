@@ -1,0 +1,74 @@
+Namespace MyDownloader.App
+
+''' <summary>
+''' The Data Tools of the Tools menu. They work on the installed-catalog INI files that ProjectSpec
+''' reads (PSCatalogsInstalled.ini, PSSymbolsInstalled.ini): one [code] section per manufacturer
+''' with its Name= and Date=.
+''' </summary>
+Public Class clsDataTools
+
+    ''' <summary>
+    ''' Convert Catalog to Legacy: each ticked, installed catalog keeps its entry as [code_LEGACY]
+    ''' named "... - LEGACY", which the server does not list, so it is no longer updated and the
+    ''' manufacturer's current catalog can be installed beside it.
+    ''' </summary>
+    Public Shared Sub MakeLegacy()
+        Dim ini As String = clsVars.pscat & "\PSCatalogsInstalled.ini"
+        Dim blocks As List(Of List(Of String)) = clsCommon.ReadINIBlocks(ini)
+        Dim converted As Integer = 0
+        For Each drow As DataRow In frmMain.maintable.Select("Checkbox = True AND Category = 'Catalogs' AND Status <> 'Not Installed' AND Status <> 'Legacy'")
+            Dim code As String = CStr(drow("mfg"))
+            Dim block As List(Of String) = blocks.Find(Function(b) String.Equals(clsCommon.INISection(b), code, StringComparison.OrdinalIgnoreCase))
+            If block Is Nothing Then Continue For
+            block.RemoveAll(Function(l) l.Split("="c)(0).Trim().Equals("Name", StringComparison.OrdinalIgnoreCase))
+            block(0) = "[" & code & "_LEGACY]"
+            block.Insert(1, "Name=" & CStr(drow("Manufacturer")) & " - LEGACY")
+            drow("Manufacturer") = CStr(drow("Manufacturer")) & " - LEGACY"
+            drow("mfg") = code & "_LEGACY"
+            drow("New") = ""
+            drow("Status") = "Legacy"
+            drow("Checkbox") = False
+            clsCommon.WriteLog("Converted to legacy: " & code)
+            converted += 1
+        Next
+        clsCommon.WriteINIBlocks(ini, blocks)
+        MsgBox(String.Format("{0} catalog(s) converted to legacy.", converted), MsgBoxStyle.Information, clsVars.appname)
+    End Sub
+
+    ''' <summary>Sorts the sections of an installed-catalog INI file by manufacturer name, A to Z.</summary>
+    Public Shared Sub SortINI(ByVal ini As String)
+        Dim blocks As List(Of List(Of String)) = clsCommon.ReadINIBlocks(ini)
+        Dim head As List(Of String) = blocks(0)
+        blocks.RemoveAt(0)
+        blocks = blocks.OrderBy(Function(b) clsCommon.ReadINI(ini, clsCommon.INISection(b), "Name", clsCommon.INISection(b)), StringComparer.OrdinalIgnoreCase).ToList()
+        blocks.Insert(0, head)
+        clsCommon.WriteINIBlocks(ini, blocks)
+    End Sub
+
+    ''' <summary>The code, name and installed date of each section of an installed-catalog INI file, as a grid to export.</summary>
+    Public Shared Function INIGrid(ByVal ini As String) As DataGridView
+        Dim dgv As New DataGridView With {.AllowUserToAddRows = False}
+        dgv.Columns.Add("Code", "Code")
+        dgv.Columns.Add("Name", "Name")
+        dgv.Columns.Add("Date", "Date")
+        For Each block As List(Of String) In clsCommon.ReadINIBlocks(ini).Skip(1)
+            Dim code As String = clsCommon.INISection(block)
+            dgv.Rows.Add(code, clsCommon.ReadINI(ini, code, "Name", code), clsCommon.ReadINI(ini, code, "Date", ""))
+        Next
+        Return dgv
+    End Function
+
+    ''' <summary>Remove Selected Manufacturer(s): drops the ticked rows' sections from their installed-catalog INI file.</summary>
+    Public Shared Sub RemoveMfgs(ByVal rows() As DataRow)
+        For Each drow As DataRow In rows
+            Dim ini As String = If(CStr(drow("Category")) = "Symbols", clsVars.pscad & "\PSSymbolsInstalled.ini", clsVars.pscat & "\PSCatalogsInstalled.ini")
+            Dim blocks As List(Of List(Of String)) = clsCommon.ReadINIBlocks(ini)
+            If blocks.RemoveAll(Function(b) String.Equals(clsCommon.INISection(b), CStr(drow("mfg")), StringComparison.OrdinalIgnoreCase)) > 0 Then
+                clsCommon.WriteINIBlocks(ini, blocks)
+                clsCommon.WriteLog(String.Format("Removed {0} {1}", drow("Manufacturer"), drow("Category")))
+            End If
+        Next
+    End Sub
+End Class
+
+End Namespace

@@ -1,0 +1,176 @@
+Imports System.ComponentModel
+Imports MyDownloader.Core
+
+Namespace MyDownloader.App
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    ' Finished downloads come here, on this form's thread, and go on to the install queue q.
+    Private WithEvents dlManager As DownloadManager = DownloadManager.Instance
+
+    ' The download manager outlives this form: a disposed form stops taking its downloads.
+    Private Sub frmMain_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
+        dlManager = Nothing
+    End Sub
+
+    ' Keeps the list of files of the update that starts in LastDL.txt beside the logs.
+    Public Sub CreateLastDL(ByVal files As ArrayList)
+        clsFile.CreateFolder(clsVars.logPath)
+        System.IO.File.WriteAllLines(clsVars.logPath & "\LastDL.txt", files.Cast(Of Object).Select(Function(f) CStr(f)).ToArray())
+    End Sub
+
+    Public Function CntUpdates(ByVal table As DataTable) As Integer
+        Return table.Select("Checkbox = True").Length
+    End Function
+
+    Public Sub datesini()
+        If Not bgwrkDatesINI.IsBusy Then bgwrkDatesINI.RunWorkerAsync()
+    End Sub
+
+    Private Function FileFilter(ByVal column As String, ByVal dlfile As String) As String
+        Return String.Format("{0} like '%{1}'", column, System.IO.Path.GetFileName(dlfile).Replace("'", "''"))
+    End Function
+
+    Private Sub dlManager_DownloadStarted(ByVal sender As Object, ByVal e As DownloaderEventArgs) Handles dlManager.DownloadStarted
+        Dim rows As New List(Of DataRow)
+        For Each cname As String In {"dllink", "dllink2", "dllink3", "dllink4", "dllink5", "dllink6", "dllink7", "dllink8", "dllink9", "dllink10"}
+            If maintable.Columns.Contains(cname) Then rows.AddRange(maintable.Select(FileFilter(cname, e.Downloader.LocalFile)))
+        Next
+        If swmaintable.Columns.Contains("File") Then rows.AddRange(swmaintable.Select(FileFilter("File", e.Downloader.LocalFile)))
+        For Each drow As DataRow In rows
+            drow.Item("Status") = "DOWNLOADING"
+        Next
+    End Sub
+
+    Private Sub dlManager_DownloadEnded(ByVal sender As Object, ByVal e As DownloaderEventArgs) Handles dlManager.DownloadEnded
+        DownloadManager.Instance.RemoveDownload(e.Downloader)
+        If e.Downloader.State = DownloaderState.Ended Then
+            clsCommon.WriteLog("Finished Download - " & e.Downloader.LocalFile)
+            If Not clsVars.SvrMode Then q.Enqueue(e.Downloader.LocalFile)
+        Else
+            clsCommon.WriteErrorLog("Download failed - " & e.Downloader.LocalFile, e.Downloader.LastError.ToString)
+        End If
+        If totaldls > 0 Then lblProgress.Text = String.Format("Done: {0}%", Math.Max(0, totaldls - DownloadManager.Instance.Downloads.Count) * 100 \ totaldls)
+        InstallNext()
+    End Sub
+
+    ' Hands the next finished download to its installer; with nothing left to download or install the update is finished.
+    Private Sub InstallNext()
+        If bgwrkDataInstall.IsBusy Or bgwrkSWInstall.IsBusy Then Exit Sub
+        If q.Count > 0 Then
+            Dim dlfile As String = CStr(q.Dequeue())
+            If swmaintable.Columns.Contains("File") AndAlso swmaintable.Select(FileFilter("File", dlfile)).Length > 0 Then
+                bgwrkSWInstall.RunWorkerAsync(dlfile)
+            Else
+                bgwrkDataInstall.RunWorkerAsync(dlfile)
+            End If
+        ElseIf MainForm.downloadList1.lvwDownloads.Items.Count = 0 Then
+            DLFinished()
+        End If
+    End Sub
+
+    Private Sub bgwrkDataInstall_Next(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles bgwrkDataInstall.RunWorkerCompleted
+        ' After the other completion handler has looked at q: the next install starts from the message loop.
+        If q.Count > 0 Then Threading.SynchronizationContext.Current.Post(Sub(x) InstallNext(), Nothing)
+    End Sub
+
+    Private Sub bgwrkSWInstall_DoWork(ByVal sender As System.Object, ByVal e As DoWorkEventArgs) Handles bgwrkSWInstall.DoWork
+        Dim dlfile As String = CStr(e.Argument)
+        Dim myprocess As New System.Diagnostics.Process
+
+        If dlfile.EndsWith(".msi", StringComparison.OrdinalIgnoreCase) Then
+            myprocess.StartInfo.FileName = "msiexec.exe"
+            myprocess.StartInfo.Arguments = " /i " & Chr(34) & dlfile & Chr(34) & " /q"
+        Else
+            myprocess.StartInfo.FileName = dlfile
+        End If
+
+        bgwrkSWInstall.ReportProgress(0, FileFilter("File", dlfile))
+        clsCommon.WriteLog("Starting Install - " & dlfile)
+
+        With myprocess
+            .Start()
+            .WaitForExit()
+            .Close()
+        End With
+
+        clsCommon.WriteLog("Finished Install - " & dlfile)
+    End Sub
+
+    Private Sub bgwrkSWInstall_ProgressChanged(ByVal sender As System.Object, ByVal e As ProgressChangedEventArgs) Handles bgwrkSWInstall.ProgressChanged
+        frmInstallPopup.Show()
+        foundRows = swmaintable.Select(CStr(e.UserState))
+
+        For fr As Integer = 0 To foundRows.Length - 1
+            foundRows(fr).Item("Status") = "INSTALLING"
+
+            With frmInstallPopup
+                .ProgressBar1.Maximum = totaldls
+                .ProgressBar1.Step = 1
+                .ProgressBar1.PerformStep()
+                .lblTitle.Text = ("INSTALLING " & foundRows(fr)("Name"))
+                .lblCount.Text = .ProgressBar1.Value & "/" & totaldls
+            End With
+            Application.DoEvents()
+        Next
+    End Sub
+
+    Private Sub bgwrkSWInstall_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As RunWorkerCompletedEventArgs) Handles bgwrkSWInstall.RunWorkerCompleted
+        If e.Error IsNot Nothing Then clsCommon.WriteErrorLog("bgwrkSWInstall", e.Error.ToString)
+        For fr As Integer = 0 To foundRows.Length - 1
+            foundRows(fr).Item("Status") = "INSTALLED"
+        Next
+
+        frmInstallPopup.Hide()
+        InstallNext()
+    End Sub
+
+    ' Writes <Server>\Dates.ini, which Client mode reads: one entry per manufacturer code with the ticked rows' names, dates and files.
+    Private Sub bgwrkDatesINI_DoWork(ByVal sender As System.Object, ByVal e As DoWorkEventArgs) Handles bgwrkDatesINI.DoWork
+        Dim dates As String = My.Settings.Server & "\Dates.ini"
+        Dim keys() As String = {"CatalogName", "CatalogDate", "CatalogFile", "SymbolsName", "SymbolsDate", "SymbolsFile", "SymbolsFile2", "SymbolsFile3", "SymbolsFile4", "SymbolsFile5", "SymbolsFile6", "SymbolsFile7", "SymbolsFile8", "SymbolsFile9", "SymbolsFile10"}
+        Dim entries As New Dictionary(Of String, Dictionary(Of String, String))
+
+        For i As Integer = 1 To CInt(ReadINI(dates, "Data", "NUMENTRIES", "0"))
+            Dim mycat As String = ReadINI(dates, "Data", CStr(i), "")
+            entries(mycat) = keys.ToDictionary(Function(k) k, Function(k) ReadINI(dates, mycat, k, ""))
+        Next
+
+        For Each drow As DataRow In maintable.Select("Checkbox = True")
+            Dim mycat As String = drow.Item("mfg").ToString
+            Dim kind As String = If(drow.Item("Category").ToString = "Catalogs", "Catalog", "Symbols")
+            If Not entries.ContainsKey(mycat) Then entries(mycat) = keys.ToDictionary(Function(k) k, Function(k) "")
+            entries(mycat)(kind & "Name") = drow.Item("Manufacturer").ToString
+            entries(mycat)(kind & "Date") = drow.Item("New").ToString
+            entries(mycat)(kind & "File") = System.IO.Path.GetFileName(drow.Item("dllink").ToString)
+            If kind = "Symbols" Then
+                For x As Integer = 2 To 10
+                    entries(mycat)("SymbolsFile" & x) = System.IO.Path.GetFileName(drow.Item("dllink" & x).ToString)
+                Next
+            End If
+        Next
+
+        Using sw As New System.IO.StreamWriter(dates, False)
+            sw.WriteLine("[Data]")
+            sw.WriteLine("NUMENTRIES=" & entries.Count)
+            For i As Integer = 0 To entries.Count - 1
+                sw.WriteLine((i + 1) & "=" & entries.Keys(i))
+            Next
+            For Each entry As KeyValuePair(Of String, Dictionary(Of String, String)) In entries
+                sw.WriteLine("[" & entry.Key & "]")
+                For Each k As String In keys.Where(Function(x) entry.Value(x) <> "")
+                    sw.WriteLine(k & "=" & entry.Value(k))
+                Next
+            Next
+        End Using
+        clsCommon.WriteLog("Wrote " & dates)
+    End Sub
+
+    Private Sub bgwrkDatesINI_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As RunWorkerCompletedEventArgs) Handles bgwrkDatesINI.RunWorkerCompleted
+        If e.Error IsNot Nothing Then clsCommon.WriteErrorLog("bgwrkDatesINI", e.Error.ToString)
+        frmInstallPopup.Close()
+        startpn()
+    End Sub
+
+End Class
+End Namespace

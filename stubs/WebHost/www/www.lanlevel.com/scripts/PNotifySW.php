@@ -1,0 +1,1 @@
+ProjectNotify,ProjectNotify,1.0,2026-12-01,/software/ProjectNotify.msi,<center>Notes Not Available</center>,Active;Space Planner,SpacePlanner,3.2,2026-11-15,/software/SpacePlanner_64Bit.msi,Faster drawing.,Active;Tech Tools,TechTools,1.1,2026-06-30,/software/TechTools.msi,<center>Notes Not Available</center>,Active;

@@ -1,0 +1,1 @@
+http://www.lanlevel.example/news/ProjectNotify.rss

@@ -1,0 +1,1 @@
+911;The beta program has ended. Please install the current release of ProjectNotify.

@@ -1,0 +1,260 @@
+Imports System.ServiceModel
+Imports System.Reflection
+Imports ProjectNotify
+Imports ProjectNotify.ServiceReference1
+
+''' <summary>
+''' Ribbon and menu commands of Notify.exe's window. The window is opened as its start opens it; its
+''' own connection fails under Mono (and its close after that is held off), so each test then hands
+''' it a DataSyncClient over NetTcp to a service in the test, which records the requests it gets.
+''' </summary>
+<TestFixture>
+Public Class CommandTests
+
+    ''' <summary>The service's part: records each request; GetSettings answers from Settings.</summary>
+    <ServiceBehavior(InstanceContextMode:=InstanceContextMode.Single, ConcurrencyMode:=ConcurrencyMode.Multiple)>
+    Friend Class RecordingService
+        Implements IDataSync
+        Public ReadOnly Calls As New Concurrent.ConcurrentQueue(Of String)
+        Public Settings As New Dictionary(Of String, String)
+        Public Saved As Dictionary(Of String, String)
+
+        Private Function Done(name As String) As Threading.Tasks.Task
+            Calls.Enqueue(name)
+            Return Threading.Tasks.Task.CompletedTask
+        End Function
+        Public Sub GetData() Implements IDataSync.GetData
+            Calls.Enqueue("GetData")
+        End Sub
+        Public Sub Download(status As String, status_schema As String) Implements IDataSync.Download
+            Calls.Enqueue("Download " & status & vbLf & status_schema)
+        End Sub
+        Public Sub CancelDownload() Implements IDataSync.CancelDownload
+            Calls.Enqueue("CancelDownload")
+        End Sub
+        Public Sub RemoveCatalogs(catalogs As String, force As Boolean) Implements IDataSync.RemoveCatalogs
+            Calls.Enqueue($"RemoveCatalogs {catalogs} {force}")
+        End Sub
+        Public Sub RepairData(data As String) Implements IDataSync.RepairData
+            Calls.Enqueue("RepairData " & data)
+        End Sub
+        Public Sub SetCatalogStatus(catalog_ids As String, status_number As Integer) Implements IDataSync.SetCatalogStatus
+            Calls.Enqueue($"SetCatalogStatus {catalog_ids} {status_number}")
+        End Sub
+        Public Function Register(systemName As String) As String Implements IDataSync.Register
+            Calls.Enqueue("Register " & systemName)
+            Return "LOGIN_REQUIRED"
+        End Function
+        Public Sub CachedRefresh() Implements IDataSync.CachedRefresh
+            Calls.Enqueue("CachedRefresh")
+        End Sub
+        Public Sub Disconnect(systemName As String) Implements IDataSync.Disconnect
+            Calls.Enqueue("Disconnect " & systemName)
+        End Sub
+        Public Sub SaveSettings(settings As Dictionary(Of String, String)) Implements IDataSync.SaveSettings
+            Saved = settings
+            Calls.Enqueue("SaveSettings")
+        End Sub
+        Public Function GetSettings() As Dictionary(Of String, String) Implements IDataSync.GetSettings
+            Calls.Enqueue("GetSettings")
+            Return Settings
+        End Function
+        Public Sub MakeBusy() Implements IDataSync.MakeBusy
+            Calls.Enqueue("MakeBusy")
+        End Sub
+        Public Sub Logout() Implements IDataSync.Logout
+            Calls.Enqueue("Logout")
+        End Sub
+        Public Function CheckDeprecation() As String Implements IDataSync.CheckDeprecation
+            Return ""
+        End Function
+        Public Function CheckDeprecationInfo() As String Implements IDataSync.CheckDeprecationInfo
+            Return ""
+        End Function
+        Public Function GetDataAsync() As Threading.Tasks.Task Implements IDataSync.GetDataAsync
+            Return Done("GetData")
+        End Function
+        Public Function DownloadAsync(status As String, status_schema As String) As Threading.Tasks.Task Implements IDataSync.DownloadAsync
+            Return Done("Download")
+        End Function
+        Public Function CancelDownloadAsync() As Threading.Tasks.Task Implements IDataSync.CancelDownloadAsync
+            Return Done("CancelDownload")
+        End Function
+        Public Function RemoveCatalogsAsync(catalogs As String, force As Boolean) As Threading.Tasks.Task Implements IDataSync.RemoveCatalogsAsync
+            Return Done("RemoveCatalogs")
+        End Function
+        Public Function RemoveDataAsync(data As String) As Threading.Tasks.Task Implements IDataSync.RemoveDataAsync
+            Return Done("RemoveData")
+        End Function
+        Public Function SetCatalogStatusAsync(catalog_ids As String, status_number As Integer) As Threading.Tasks.Task Implements IDataSync.SetCatalogStatusAsync
+            Return Done("SetCatalogStatus")
+        End Function
+        Public Function RegisterAsync(systemName As String) As Threading.Tasks.Task(Of String) Implements IDataSync.RegisterAsync
+            Return Threading.Tasks.Task.FromResult(Register(systemName))
+        End Function
+        Public Function DisconnectAsync(systemName As String) As Threading.Tasks.Task Implements IDataSync.DisconnectAsync
+            Return Done("Disconnect")
+        End Function
+        Public Function SaveSettingsAsync(settings As Dictionary(Of String, String)) As Threading.Tasks.Task Implements IDataSync.SaveSettingsAsync
+            Return Done("SaveSettings")
+        End Function
+        Public Function GetSettingsAsync() As Threading.Tasks.Task(Of Dictionary(Of String, String)) Implements IDataSync.GetSettingsAsync
+            Return Threading.Tasks.Task.FromResult(GetSettings())
+        End Function
+        Public Function MakeBusyAsync() As Threading.Tasks.Task Implements IDataSync.MakeBusyAsync
+            Return Done("MakeBusy")
+        End Function
+        Public Function LoginAsync(data As String) As Threading.Tasks.Task(Of Boolean) Implements IDataSync.LoginAsync
+            Return Threading.Tasks.Task.FromResult(False)
+        End Function
+        Public Function LogoutAsync() As Threading.Tasks.Task Implements IDataSync.LogoutAsync
+            Return Done("Logout")
+        End Function
+        Public Function CheckDeprecationAsync() As Threading.Tasks.Task(Of String) Implements IDataSync.CheckDeprecationAsync
+            Return Threading.Tasks.Task.FromResult("")
+        End Function
+        Public Function CheckDeprecationInfoAsync() As Threading.Tasks.Task(Of String) Implements IDataSync.CheckDeprecationInfoAsync
+            Return Threading.Tasks.Task.FromResult("")
+        End Function
+    End Class
+
+    Private ReadOnly settings As MyDownloader.App.Settings = MyDownloader.App.Settings.Default
+    Private frm As frmMain
+    Private service As RecordingService
+    Private host As ServiceHost
+    Private keepOpen As Boolean
+    Private opened As DialogWatcher
+
+    ''' <summary>Opens the window as the program does; the failed connection's two questions are answered No.</summary>
+    <SetUp>
+    Public Sub OpenWindow()
+        settings.isLicenseAgreed = True
+        settings.Save()
+        Globals.isLoggedIn = False
+        keepOpen = True
+        frm = Global.My.MyProject.Forms.frmMain
+        AddHandler frm.FormClosing, Sub(s, e) e.Cancel = e.Cancel OrElse keepOpen
+        opened = New DialogWatcher(answers:={DialogResult.No, DialogResult.No})
+        frm.Show()
+        Assert.That(DialogWatcher.WaitFor(Function() opened.Said("Do you want to contact support?")))
+        opened.Dispose()
+    End Sub
+
+    <TearDown>
+    Public Sub CloseWindow()
+        keepOpen = False
+        Using w As New DialogWatcher()
+            If Not frm.IsDisposed Then frm.Close()
+            DialogWatcher.WaitFor(Function() frm.IsDisposed, 5)
+        End Using
+        If host IsNot Nothing Then host.Abort()
+        host = Nothing
+    End Sub
+
+    ''' <summary>Gives the window a client connected to the recording service, as ConnectToService would.</summary>
+    Private Sub Connect()
+        Dim port As Integer
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        service = New RecordingService
+        host = New ServiceHost(service)
+        Dim address As String = $"net.tcp://localhost:{port}/clp/server"
+        host.AddServiceEndpoint(GetType(IDataSync), New NetTcpBinding(SecurityMode.None), address)
+        host.Open()
+        Dim client As New DataSyncClient(New InstanceContext(New CallbackHandler()), New NetTcpBinding(SecurityMode.None), New EndpointAddress(address))
+        client.Open()
+        GetType(frmMain).GetProperty("client", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, client)
+    End Sub
+
+    ''' <summary>Clicks a ribbon item as the ribbon does.</summary>
+    Private Shared Sub Click(item As Object)
+        item.GetType().GetMethod("PerformClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, Nothing)
+    End Sub
+
+    ''' <summary>The requests the service got, once count of them have arrived.</summary>
+    Private Function Requests(count As Integer) As List(Of String)
+        DialogWatcher.WaitFor(Function() service.Calls.Count >= count, 10)
+        Return service.Calls.ToList()
+    End Function
+
+    ''' <summary>Clicks the dialog's button of that name or text.</summary>
+    Private Shared Function Closes(f As Form, button As String) As Boolean
+        Dim all = f.Controls.Find(button, True).Concat(Descendants(f).Where(Function(c) c.Text = button))
+        CType(all.First(), Button).PerformClick()
+        Return True
+    End Function
+
+    Private Shared Function Descendants(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(Descendants(x)))
+    End Function
+
+    <Test>
+    Public Sub Server_DefaultsFillTheBoxes_SaveStoresThePortsAndReconnects()
+        settings.svr_address = "10.1.2.3"
+        settings.svr_port = 1
+        settings.client_port = 2
+        Dim boxes As String = Nothing
+        Globals.clientlog.Clear()
+        Using w As New DialogWatcher(Function(f)
+                                         If TypeOf f IsNot frmServer Then Return False
+                                         Dim s = DirectCast(f, frmServer)
+                                         s.btnDefaultIP.PerformClick() : s.btnDefaultSvrPort.PerformClick() : s.btnDefaultClientPort.PerformClick()
+                                         boxes = $"{s.txtAddress.Text} {s.txtSvrPort.Text} {s.txtClientPort.Text}"
+                                         Return Closes(f, "btnSave")
+                                     End Function, {DialogResult.No, DialogResult.No})
+            Click(frm.ribServer)
+            DialogWatcher.WaitFor(Function() w.Said("contact support"), 10)
+        End Using
+        Assert.That(boxes, [Is].EqualTo("127.0.0.1 8730 8731"))
+        Assert.That($"{settings.svr_address} {settings.svr_port} {settings.client_port}", [Is].EqualTo("127.0.0.1 8730 8731"))
+        Dim log = Globals.clientlog.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Message"))).ToList()
+        Assert.That(log, Has.Some.StartsWith("Connecting to CI Library Warehouse service (attempt 1/5)"))
+    End Sub
+
+    <Test>
+    Public Sub SetDataPath_OkStoresThePathAndRefreshesFromTheService()
+        Connect()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "NotifyData")
+        Using w As New DialogWatcher(Function(f)
+                                         If TypeOf f IsNot Configura.Lib.UI.frmProjectSpec Then Return False
+                                         f.Controls.OfType(Of TextBox)().First().Text = path
+                                         Return Closes(f, "OK")
+                                     End Function)
+            Click(frm.ribPath)
+        End Using
+        Assert.That(Configura.Lib.PMPointer.GetDataPath(), [Is].EqualTo(path))
+        Assert.That(Requests(2), [Is].EqualTo({"Register " & My.Computer.Name, "GetData"}))
+    End Sub
+
+    <Test>
+    Public Sub Server_AddFirewallRunsPortConfigWithTheClientPort_NonNumericTextStartsNothing()
+        Dim log As String = IO.Path.GetTempFileName()
+        Dim dir As String = Environment.CurrentDirectory
+        Environment.SetEnvironmentVariable("PORTCONFIG_LOG", log)
+        Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+        settings.client_port = 8731
+        Dim boxes As String = Nothing
+        Try
+            Using w As New DialogWatcher(Function(f)
+                                             If TypeOf f IsNot frmServer OrElse boxes IsNot Nothing Then Return False
+                                             Dim s = DirectCast(f, frmServer)
+                                             s.txtClientPort.Text = "8800"
+                                             Closes(f, "Button1")
+                                             s.txtClientPort.Text = "88x0"
+                                             Closes(f, "Button1")
+                                             boxes = s.txtClientPort.Text
+                                             f.Close()
+                                             Return True
+                                         End Function)
+                Click(frm.ribServer)
+            End Using
+        Finally
+            Environment.CurrentDirectory = dir
+            Environment.SetEnvironmentVariable("PORTCONFIG_LOG", Nothing)
+        End Try
+        Assert.That(IO.File.ReadAllLines(log), [Is].EqualTo({"8800"}))
+        Assert.That(settings.client_port, [Is].EqualTo(8731))
+    End Sub
+End Class

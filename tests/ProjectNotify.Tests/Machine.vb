@@ -1,0 +1,22 @@
+Imports System.IO
+
+' Sets the machine up as start.sh does for ProjectNotify: the web host stand-in runs, and the INI files that the
+' installer and the data installs write (ProgramData\LanleVel) say what is installed, some of it with older dates.
+<SetUpFixture>
+Public Class Machine
+    Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
+    Public Shared ReadOnly LanleVel As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "LanleVel")
+
+    <OneTimeSetUp>
+    Public Sub SetUp()
+        Using p As Process = Process.Start(New ProcessStartInfo("bash", "start.sh webhost") With {.UseShellExecute = False, .WorkingDirectory = Root})
+            p.WaitForExit()
+        End Using
+        Dim data As String = Path.Combine(Root, "tests", "ProjectNotify.Tests", "ProgramData", "LanleVel")
+        For Each f As String In Directory.GetFiles(data, "*.ini", SearchOption.AllDirectories)
+            Dim target As String = Path.Combine(LanleVel, f.Substring(data.Length + 1))
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            File.Copy(f, target, True)
+        Next
+    End Sub
+End Class

@@ -1,0 +1,67 @@
+Imports MyDownloader.App
+
+''' <summary>frmMain as the application framework opens it: Load reads the paths and runs startpn on the test thread.</summary>
+<TestFixture>
+Public Class StartTests
+
+    Private ReadOnly settings As Settings = Settings.Default
+
+    ''' <summary>Status and the colour CellFormatting gives it, per row, as "NAME|Category|Status|Colour".</summary>
+    Private Shared Function Rows(grid As DataGridView, name As String, category As String) As String()
+        Dim colour As Color
+        Dim look As DataGridViewCellFormattingEventHandler = Sub(s, e) colour = e.CellStyle.ForeColor
+        AddHandler grid.CellFormatting, look
+        Rows = grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r)
+                                                               colour = Color.Empty
+                                                               Dim status As Object = r.Cells("Status").FormattedValue
+                                                               Return String.Join("|", r.Cells(name).Value, If(category = "", "", r.Cells(category).Value), status, colour.Name)
+                                                           End Function).ToArray()
+        RemoveHandler grid.CellFormatting, look
+    End Function
+
+    <Test>
+    Public Sub Start_ShowsLoadingInTheTrayThenListsDataAndSoftwareWithStatusesAndColours()
+        settings.isFirstUse = False
+        Using w As New DialogWatcher(), main As New frmMain()
+            main.Show()
+            Assert.That(main.NotifyIcon1.Text, [Is].EqualTo("Loading..."))
+            Assert.That(main.NotifyIcon1.Visible)
+            Assert.That(DialogWatcher.WaitFor(Function() main.NotifyIcon1.Text = "ProjectNotify", 60), "loaded")
+
+            Assert.That(Rows(main.MFGGrid, "Manufacturer", "Category"), [Is].EquivalentTo({
+                "ACME SEATING|Catalogs|UPDATE REQUIRED|Red", "ACME SEATING SYMBOLS|Symbols|Currently Updated|Green",
+                "BOLT TABLES|Catalogs|Currently Updated|Green", "BOLT TABLES SYMBOLS|Symbols|Not Installed|0",
+                "CRUX STORAGE|Catalogs|Not Installed|0", "OLDCO CABINETS|Catalogs|Legacy|Gray"}))
+            Assert.That(main.MFGGrid.Rows(0).Cells("Manufacturer").Value, [Is].EqualTo("ACME SEATING"), "updates first, ticked")
+            Assert.That(Rows(main.SWGrid, "Name", ""), [Is].EquivalentTo({
+                "SPACE PLANNER||UPDATE REQUIRED|Red", "PROJECTNOTIFY||Currently Updated|Green", "TECH TOOLS||Not Installed|0"}))
+            Assert.That({main.DataTab.Text, main.SWTab.Text}, [Is].EqualTo({"Manufacturer Data (1)", "Software (1)"}))
+            Assert.That(w.Seen, [Is].Empty)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub FirstUse_ShowsTheSetupWizardAndSkipsTheLoad_TheNextStartLoads()
+        settings.isFirstUse = True
+        Dim wizards As Integer = 0
+        Using w As New DialogWatcher(Function(f)
+                                         If TypeOf f IsNot frmFirstUse Then Return False
+                                         wizards += 1
+                                         f.DialogResult = DialogResult.OK
+                                         Return True
+                                     End Function)
+            Using first As New frmMain()
+                first.Show()
+                Assert.That(wizards, [Is].EqualTo(1))
+                Assert.That(first.bgwrkLoadData.IsBusy, [Is].False, "no load")
+                Assert.That(settings.isFirstUse, [Is].False)
+            End Using
+            Using nextStart As New frmMain()
+                nextStart.Show()
+                Assert.That(nextStart.bgwrkLoadData.IsBusy, "loads")
+                Assert.That(DialogWatcher.WaitFor(Function() nextStart.NotifyIcon1.Text = "ProjectNotify", 60))
+            End Using
+            Assert.That(wizards, [Is].EqualTo(1))
+        End Using
+    End Sub
+End Class
