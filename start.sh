@@ -8,29 +8,34 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 prog=${1:?program name}; shift
 # Web host stand-in (stubs/WebHost): the code's host names point at 127.0.0.1, Mono trusts its self-signed
-# certificate, and it serves stubs/WebHost/www on ports 80 and 443 in the background (pid in webhost.pid).
-web=stubs/WebHost
+# certificate (one per machine), and it serves stubs/WebHost/www on ports 80 and 443 in the background.
+web=stubs/WebHost cert=${XDG_CONFIG_HOME:-$HOME/.config}/webhost-stand-in
 for h in www.lanlevel.example www.lanlevel.com www.updates.example; do
   grep -q "[[:space:]]$h\$" /etc/hosts || echo "127.0.0.1 $h" >>/etc/hosts
 done
-if [ ! -f $web/cert/webhost.pfx ]; then
-  mkdir -p $web/cert
-  openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj /CN=www.lanlevel.example \
+if [ ! -f $cert/webhost.pfx ]; then
+  mkdir -p $cert
+  openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=www.lanlevel.example/O=web host stand-in $(date +%s)" \
     -addext "subjectAltName=DNS:www.lanlevel.example,DNS:www.lanlevel.com,DNS:www.updates.example" \
-    -keyout $web/cert/webhost.key -out $web/cert/webhost.crt 2>/dev/null
+    -keyout $cert/webhost.key -out $cert/webhost.crt 2>/dev/null
   openssl pkcs12 -export -passout pass:webhost -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1 \
-    -inkey $web/cert/webhost.key -in $web/cert/webhost.crt -out $web/cert/webhost.pfx
+    -inkey $cert/webhost.key -in $cert/webhost.crt -out $cert/webhost.pfx
 fi
-cert-sync --quiet --user $web/cert/webhost.crt
+cert-sync --quiet --user $cert/webhost.crt
+exec 9>$web/webhost.lock; flock 9   # one start at a time
 if ! (exec 3<>/dev/tcp/127.0.0.1/443) 2>/dev/null; then
   [ -f $web/bin/Debug/WebHost.exe ] || ./build.sh
-  nohup mono $web/bin/Debug/WebHost.exe </dev/null >$web/webhost.log 2>&1 &
+  nohup mono $web/bin/Debug/WebHost.exe </dev/null >$web/webhost.log 2>&1 9>&- &
   echo $! >$web/webhost.pid
   for i in $(seq 50); do (exec 3<>/dev/tcp/127.0.0.1/443) 2>/dev/null && break; sleep 0.2; done
 fi
+exec 9>&-
 case "$prog" in
   pnupdate) exe=003_AutoUpdate/src/bin/Debug/pnupdate.exe ;;
   Notify) exe=002_ProjectNotify/src/bin/Debug/Notify.exe ;;
+  ProjectNotify) exe=002_ProjectNotify/src/bin/Debug/ProjectNotify.exe
+    # The installer and the data installs write these INI files (%ProgramData%, /usr/share under Mono); samples stand in.
+    [ -f /usr/share/LanleVel/PMVersions.ini ] || cp -r tests/ProjectNotify.Tests/ProgramData/LanleVel /usr/share/ ;;
   webhost) exit 0 ;;
   ErrorReportExample) exe=001_ErrorReporting/example/bin/Debug/ErrorReportExample.exe
     # The installer writes the registration key that the report dialog reads; an empty one stands in for it.
@@ -40,5 +45,9 @@ case "$prog" in
 esac
 [ -f "$exe" ] || ./build.sh
 cd "$(dirname "$exe")"
-if [ -n "${DISPLAY:-}" ]; then exec mono "$(basename "$exe")" "$@"; fi
-exec xvfb-run -a -s "-screen 0 1280x1024x24" mono "$(basename "$exe")" "$@"
+# pnupdate stops ProjectNotify by its process name; Mono names a process after its runtime binary, so
+# ProjectNotify runs on a copy of the runtime that bears its name.
+host=mono
+if [ "$prog" = ProjectNotify ]; then host=./ProjectNotify; cp -u "$(readlink -f "$(command -v mono)")" $host; fi
+if [ -n "${DISPLAY:-}" ]; then exec $host "$(basename "$exe")" "$@"; fi
+exec xvfb-run -a -s "-screen 0 1280x1024x24" $host "$(basename "$exe")" "$@"

@@ -109,8 +109,8 @@ Public Class Downloader
                     End If
                     output.Write(buffer, 0, n)
                     Transfered += n
-                    Rate = (Transfered - startBytes) / Math.Max(0.001, (Date.UtcNow - started).TotalSeconds)
                     DownloadManager.Instance.SpeedLimit?.WaitFor(n)
+                    Rate = (Transfered - startBytes) / Math.Max(0.001, (Date.UtcNow - started).TotalSeconds)
                 Loop
             End Using
         End Using

@@ -2,7 +2,7 @@
 ' them at 127.0.0.1): HTTP on port 80, HTTPS on port 443 with a self-signed certificate (made by start.sh).
 ' Every GET answers with the file <data folder>\<host>\<path>; every POST is stored as a file in the posts
 ' folder and then answered like a GET.
-' Usage: WebHost.exe [data folder (www)] [posts folder (posts)] [certificate (cert\webhost.pfx)]
+' Usage: WebHost.exe [data folder (www)] [posts folder (posts)] [certificate (%AppData%\webhost-stand-in\webhost.pfx)]
 Imports System.IO
 Imports System.Net
 Imports System.Net.Security
@@ -20,7 +20,7 @@ Module WebHost
         Dim home As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..")
         dataFolder = Path.GetFullPath(If(args.Length > 0, args(0), Path.Combine(home, "www")))
         postsFolder = Path.GetFullPath(If(args.Length > 1, args(1), Path.Combine(home, "posts")))
-        certificate = New X509Certificate2(If(args.Length > 2, args(2), Path.Combine(home, "cert", "webhost.pfx")), "webhost")
+        certificate = New X509Certificate2(If(args.Length > 2, args(2), Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "webhost-stand-in", "webhost.pfx")), "webhost")
         Directory.CreateDirectory(postsFolder)
         Dim https As New Thread(Sub() Listen(443, True))
         https.Start()

@@ -40,7 +40,8 @@ Public Class DialogWatcher
                 Dim field As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Seen.Add(f.Text & ": " & CStr(field?.GetValue(f)))
                 Dim answer As DialogResult = If(answers.Count > 0, answers.Dequeue(), DialogResult.OK)
-                If answer = DialogResult.OK AndAlso Not HasButton(f, DialogResult.OK) Then answer = DialogResult.Yes
+                Dim buttons = CType(f.GetType().GetField("msgbox_buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), MessageBoxButtons)
+                If answer = DialogResult.OK AndAlso (buttons = MessageBoxButtons.YesNo OrElse buttons = MessageBoxButtons.YesNoCancel) Then answer = DialogResult.Yes
                 f.DialogResult = answer
                 f.Close()
             ElseIf f.Modal AndAlso onForm IsNot Nothing Then
@@ -48,10 +49,6 @@ Public Class DialogWatcher
             End If
         Next
     End Sub
-
-    Private Shared Function HasButton(f As Form, result As DialogResult) As Boolean
-        Return f.Controls.OfType(Of Button)().Any(Function(b) b.DialogResult = result)
-    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         timer.Stop()

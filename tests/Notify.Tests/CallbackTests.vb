@@ -15,6 +15,12 @@ Public Class CallbackTests
     Private frm As frmMain
     Private cb As CallbackHandler
     Private oldProgramData As String
+    Private ReadOnly crashes As New List(Of String)
+
+    ''' <summary>An exception in a message handler (paint, click): on Mono it ends the program.</summary>
+    Private Sub Crashed(sender As Object, e As Threading.ThreadExceptionEventArgs)
+        crashes.Add(e.Exception.ToString())
+    End Sub
 
     ''' <summary>The window as it stands once connected: Shown (which connects) is left out, Mono has no client.</summary>
     Private Class ConnectedForm
@@ -36,6 +42,8 @@ Public Class CallbackTests
 
     <SetUp>
     Public Sub OpenWindow()
+        crashes.Clear()
+        AddHandler Application.ThreadException, AddressOf Crashed
         settings.isLicenseAgreed = True
         settings.group_installed = False
         settings.group_data_bycat = False
@@ -64,11 +72,33 @@ Public Class CallbackTests
         Globals.ds = Nothing
         Globals.isLoggedIn = False
         Globals.isOfflineMode = False
+        RemoveHandler Application.ThreadException, AddressOf Crashed
+        Assert.That(crashes, [Is].Empty)
     End Sub
 
 #Region "Service data"
     Private Shared ReadOnly Enterprises As New Dictionary(Of Integer, String()) From {
         {1, {"Acme", "ACM"}}, {2, {"Birch", "BIR"}}, {3, {"Zenith", "ZEN"}}}
+
+    Private Shared Function CatalogTable(name As String) As DataTable
+        Dim t As New DataTable(name)
+        t.Columns.Add("checkbox", GetType(Boolean))
+        For Each c In {"CAT_ID", "ENT_ID", "CAT_NAME", "ORIGIN_CAT_ID", "VER", "CAT_CODE", "ENT_CODE", "ENT_NAME", "START_DATE", "END_DATE", "DISABLE", "PROGRESS", "status", "downloadspeed"}
+            t.Columns.Add(c, If(c.EndsWith("_ID"), GetType(Integer), GetType(String)))
+        Next
+        Return t
+    End Function
+
+    Private Shared Function EnterpriseTable(name As String) As DataTable
+        Dim t As New DataTable(name)
+        t.Columns.Add("ID", GetType(Integer))
+        t.Columns.Add("ENT_NAME")
+        t.Columns.Add("ENT_CODE")
+        For Each c In {"HasSymbols", "HasFiles", "HasLayers", "HasSwatches", "HasMaterials"}
+            t.Columns.Add(c, GetType(Boolean))
+        Next
+        Return t
+    End Function
 
     Private Shared Sub AddCat(t As DataTable, ent As Integer, cat As Integer, name As String, code As String, ver As String, status As String, Optional endDate As String = "", Optional disable As String = "0")
         t.Rows.Add(False, cat, ent, name, cat, ver, code, Enterprises(ent)(1), Enterprises(ent)(0), "2020-01-01", endDate, disable, "", status, "")
@@ -79,37 +109,40 @@ Public Class CallbackTests
     End Sub
 
     ''' <summary>
-    ''' Acme has three catalogs and its data installed and a new one (Desks) to get; Birch has one to
-    ''' get; Zenith only an expired legacy catalog. Without online, ENT_REMOTE is empty.
+    ''' The tables of PushData (ids are numbers). Acme has three catalogs and its data installed and
+    ''' a new one (Desks) to get; Birch has one to get; Zenith only an expired legacy catalog; more
+    ''' enterprises (Corp, Dorp, ...) have one to get each. Without online, ENT_REMOTE is empty.
     ''' </summary>
     Private Shared Function ServiceData(Optional online As Boolean = True, Optional moreEnterprises As Integer = 0) As DataSet
-        Dim t As New clsDataSet
         Dim data As New DataSet("DATA")
-        For Each dt In {t.cat_local, t.cat_remote, t.ent_local, t.ent_remote, t.data_local, t.data_remote, t.data_updates, t.cat_updates, t.status, t.main_dt}
-            data.Tables.Add(dt)
+        For Each n In {"CAT_LOCAL", "CAT_REMOTE", "DATA_LOCAL", "DATA_REMOTE", "DATA_UPDATES", "CAT_UPDATES", "STATUS", "MAIN"}
+            data.Tables.Add(CatalogTable(n))
         Next
-        For Each dt In {t.cat_local, t.cat_remote, t.main_dt}
+        data.Tables.Add(EnterpriseTable("ENT_LOCAL"))
+        data.Tables.Add(EnterpriseTable("ENT_REMOTE"))
+        Dim t = data.Tables
+        For Each dt In {t("CAT_LOCAL"), t("CAT_REMOTE"), t("MAIN")}
             AddCat(dt, 1, 11, "Chairs", "CHR", "2024", "Installed")
             AddCat(dt, 1, 13, "Chairs", "CHR", "2025", "Installed")
             AddCat(dt, 1, 14, "Lamps", "LMP", "2025", "Installed")
         Next
-        For Each dt In {t.cat_remote, t.main_dt}
+        For Each dt In {t("CAT_REMOTE"), t("MAIN")}
             AddCat(dt, 1, 12, "Desks", "DSK", "2025", "New")
             AddCat(dt, 2, 21, "Tables", "TBL", "2025", "Not Installed")
             AddCat(dt, 3, 31, "Sofas", "SOF", "2019", "Not Installed", "2020-12-31", "4")
         Next
-        AddCat(t.data_local, 1, 0, "Acme Data", "", "2025", "Installed")
-        AddEnt(t.ent_local, 1, True)
+        AddCat(t("DATA_LOCAL"), 1, 0, "Acme Data", "", "2025", "Installed")
+        AddEnt(t("ENT_LOCAL"), 1, True)
         If online Then
-            AddEnt(t.ent_remote, 1, True)
-            AddEnt(t.ent_remote, 2)
-            AddEnt(t.ent_remote, 3)
+            AddEnt(t("ENT_REMOTE"), 1, True)
+            AddEnt(t("ENT_REMOTE"), 2)
             For i = 1 To moreEnterprises
                 Dim name = ChrW(AscW("C"c) + i - 1) & "orp"
                 Enterprises(100 + i) = {name, name.ToUpper()}
-                AddEnt(t.ent_remote, 100 + i)
-                AddCat(t.cat_remote, 100 + i, 1000 + i, "Cat " & i, "C" & i, "2025", "Not Installed")
+                AddEnt(t("ENT_REMOTE"), 100 + i)
+                AddCat(t("CAT_REMOTE"), 100 + i, 1000 + i, "Cat " & i, "C" & i, "2025", "Not Installed")
             Next
+            AddEnt(t("ENT_REMOTE"), 3)
         End If
         Return data
     End Function
@@ -117,11 +150,11 @@ Public Class CallbackTests
     ''' <summary>A STATUS table as the service pushes it: the queued rows of the given catalogs.</summary>
     Private Shared Function StatusData(ParamArray cats As Integer()) As DataSet
         Dim all = ServiceData().Tables("MAIN")
-        Dim t As New clsDataSet
         Dim data As New DataSet("DATA")
-        data.Tables.Add(t.status)
+        Dim status = CatalogTable("STATUS")
+        data.Tables.Add(status)
         For Each r As DataRow In all.Rows
-            If cats.Contains(CInt(r("CAT_ID"))) Then t.status.ImportRow(r)
+            If cats.Contains(CInt(r("CAT_ID"))) Then status.ImportRow(r)
         Next
         Return data
     End Function
@@ -191,6 +224,19 @@ Public Class CallbackTests
     End Sub
 
     <Test>
+    Public Sub PushData_Unreadable_ReportsItKeepsTheTilesAndUnlocks()
+        Using w As New DialogWatcher()
+            PushData(ServiceData())
+            cb.isBusy(True)
+            cb.PushData("<DATA><MAIN>", ServiceData().GetXmlSchema())
+            Assert.That(w.Seen, Has.Count.EqualTo(1))
+            Assert.That(w.Seen(0), Does.StartWith("Error: Error reading dataset from service."))
+        End Using
+        Assert.That(frm.tcBasic.Groups.Count, [Is].EqualTo(3))
+        Assert.That(frm.tcBasic.Enabled)
+    End Sub
+
+    <Test>
     Public Sub PushStatus_FillsTheUpdateQueue()
         Using w As New DialogWatcher()
             PushData(ServiceData())
@@ -200,9 +246,11 @@ Public Class CallbackTests
         Assert.That(Queue(), [Is].EqualTo({"12:New", "21:Not Installed"}))
         Assert.That(frm.fgStatus.Rows.Count - 1, [Is].EqualTo(2))
         Assert.That(frm.fgStatus.Cols("CAT_NAME")(2), [Is].EqualTo("Tables"))
+        Assert.That({frm.fgStatus.Cols(1).Caption, frm.fgStatus.Cols("CAT_ID").Visible}, [Is].EqualTo({"Status", False}))
     End Sub
+
     <Test>
-    Public Sub Tiles_ClickQueuesTheEnterprise_UncheckDropsIt_InstalledAsksToRemove()
+    Public Sub Tiles_CheckQueuesTheEnterprise_UncheckDropsIt_ClickOnInstalledAsksToRemove()
         Using w As New DialogWatcher(answers:={DialogResult.No})
             PushData(ServiceData())
             Paint()
@@ -241,18 +289,26 @@ Public Class CallbackTests
         Assert.That(Queue(), [Is].Empty)
         Assert.That(frm.fgLegacy.StartEditing(version, col) AndAlso frm.fgLegacy.FinishEditing())
         Assert.That(Queue(), [Is].EqualTo({"31:Not Installed"}))
+        ' Clear Queue takes the legacy checks off too.
+        frm.ClearAllToolStripMenuItem.PerformClick()
+        Assert.That(Queue(), [Is].Empty)
+        Assert.That(frm.fgLegacy.GetCellCheck(version, col), [Is].EqualTo(CheckEnum.Unchecked))
     End Sub
 
     <Test>
     Public Sub UpdateQueue_RemoveSelectedFixesTheTile_ClearQueueEmptiesIt()
         Using w As New DialogWatcher()
-            PushData(ServiceData())
-            PushStatus(StatusData(12, 21))
+            ' The service has Acme's new Desks queued.
+            Dim data = ServiceData()
+            data.Tables("STATUS").ImportRow(data.Tables("MAIN").Select("CAT_ID=12")(0))
+            PushData(data)
+            Assert.That({TileOf(1).Checked, TileOf(1).Text3 = "1"}, [Is].EqualTo({True, True}))
+            TileOf(2).Checked = True
+            Assert.That(Queue(), [Is].EqualTo({"12:New", "21:Not Installed"}))
             frm.fgStatus.Select(1, 1)
             frm.RemoveToolStripMenuItem.PerformClick()
             Assert.That(Queue(), [Is].EqualTo({"21:Not Installed"}))
-            Assert.That(TileOf(1).IntValue2, [Is].EqualTo(-1))
-            TileOf(2).Checked = True
+            Assert.That({TileOf(1).Checked, TileOf(1).Text3 = "0"}, [Is].EqualTo({False, True}))
             frm.ClearAllToolStripMenuItem.PerformClick()
             Assert.That(Queue(), [Is].Empty)
             Assert.That(frm.fgStatus.Rows.Count, [Is].EqualTo(1))
@@ -294,6 +350,7 @@ Public Class CallbackTests
             cb.DownloadsComplete(2, 1)
             Assert.That(frm.lblStatus.Text, [Is].EqualTo("Downloads Completed (1 Errors)"))
             Assert.That(frm.SmoothProgressBar1.Visible OrElse frm.lblStatus.Visible, [Is].False)
+            Assert.That(frm.btnStart2.Enabled AndAlso frm.btnStart2.Text <> " Cancel")
             Assert.That(frm.tcBasic.Enabled)
             Assert.That(w.Seen, [Is].Empty)
         End Using

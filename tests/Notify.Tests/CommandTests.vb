@@ -18,6 +18,7 @@ Public Class CommandTests
         Public ReadOnly Calls As New Concurrent.ConcurrentQueue(Of String)
         Public Settings As New Dictionary(Of String, String)
         Public Saved As Dictionary(Of String, String)
+        Public Downloaded As String()
 
         Private Function Done(name As String) As Threading.Tasks.Task
             Calls.Enqueue(name)
@@ -27,7 +28,8 @@ Public Class CommandTests
             Calls.Enqueue("GetData")
         End Sub
         Public Sub Download(status As String, status_schema As String) Implements IDataSync.Download
-            Calls.Enqueue("Download " & status & vbLf & status_schema)
+            Downloaded = {status, status_schema}
+            Calls.Enqueue("Download")
         End Sub
         Public Sub CancelDownload() Implements IDataSync.CancelDownload
             Calls.Enqueue("CancelDownload")
@@ -147,6 +149,7 @@ Public Class CommandTests
             If Not frm.IsDisposed Then frm.Close()
             DialogWatcher.WaitFor(Function() frm.IsDisposed, 5)
         End Using
+        If Not frm.IsDisposed Then frm.Dispose()
         If host IsNot Nothing Then host.Abort()
         host = Nothing
     End Sub
@@ -256,5 +259,125 @@ Public Class CommandTests
         End Try
         Assert.That(IO.File.ReadAllLines(log), [Is].EqualTo({"8800"}))
         Assert.That(settings.client_port, [Is].EqualTo(8731))
+    End Sub
+
+    ''' <summary>Pushes the service's data to the window as its PushData callback does: two enterprises,
+    ''' Acme (12) with two installed catalogues of version 1, Birch (40); a data row each; queue rows as given.</summary>
+    Private Sub Push(ParamArray queue As String())
+        Dim data As New clsDataSet
+        Dim sent As New DataSet
+        For Each t In {data.cat_local, data.cat_remote, data.ent_local, data.ent_remote, data.data_local, data.data_remote, data.data_updates, data.cat_updates, data.status, data.main_dt}
+            sent.Tables.Add(t)
+        Next
+        For Each ent In {data.ent_local, data.ent_remote}
+            ent.Rows.Add("12", "Acme", "AC", True, True, True, True, True)
+            ent.Rows.Add("40", "Birch", "BI", True, True, True, True, True)
+        Next
+        For Each cat In {data.cat_local, data.main_dt}
+            cat.Rows.Add(False, "345", "12", "Chairs", "345", "1", "CH", "AC", "Acme", "2020-01-01", "", "0", "", "Installed", "")
+            cat.Rows.Add(False, "346", "12", "Desks", "346", "1", "DE", "AC", "Acme", "2020-01-01", "", "0", "", "Installed", "")
+        Next
+        data.cat_remote.Rows.Add(False, "347", "40", "Tables", "347", "2", "TA", "BI", "Birch", "2020-01-01", "", "0", "", "New", "")
+        data.data_local.Rows.Add(False, "0", "12", "Acme Data", "0", "1", "", "AC", "Acme", "", "", "0", "", "Installed", "")
+        data.data_local.Rows.Add(False, "0", "40", "Birch Data", "0", "1", "", "BI", "Birch", "", "", "0", "", "Installed", "")
+        For Each q In queue
+            Dim f = q.Split(";"c)
+            data.status.Rows.Add(False, f(0), f(1), f(2), f(0), "2", "", "", f(3), "", "", "0", f(4), f(5), "")
+        Next
+        frm.BindData(sent.GetXml, sent.GetXmlSchema)
+    End Sub
+
+    <Test>
+    Public Sub Settings_ShowsTheServiceValues_SendsTheEditedOnesAndKeepsThemeAndDebugLocally()
+        Connect()
+        Push()
+        For Each kv In {"EnableSpeedLimit=False", "SpeedLimit=500", "ManualProxyConfig=False", "HttpProxy=proxy.local", "ProxyPort=3128",
+                        "ProxyUsername=u", "ProxyPassword=p", "isScheduleEnabled=True", "Schedule=12/15/2026 02:30:00", "EnterpriseExceptions=40",
+                        "CatalogRetention=3", "IncludeMaterials=True", "useInitialZips=False", "useTestServers=False", "isAnalyticsLocal=False"}
+            service.Settings(kv.Split("="c)(0)) = kv.Split("="c)(1)
+        Next
+        settings.isDarkTheme = False
+        settings.isDebug = False
+        Dim seen As New List(Of String)
+        Using w As New DialogWatcher(Function(f)
+                                         If TypeOf f Is frmEnterpriseExceptions Then
+                                             Dim x = DirectCast(f, frmEnterpriseExceptions)
+                                             seen.Add(String.Join(",", x.lstEnterprises.CheckedItems.Cast(Of String)()))
+                                             x.lstEnterprises.SetItemChecked(0, True)
+                                             Return Closes(f, "btnOK")
+                                         End If
+                                         If TypeOf f IsNot frmSettings OrElse Application.OpenForms.OfType(Of frmEnterpriseExceptions).Any() Then Return False
+                                         Dim s = DirectCast(f, frmSettings)
+                                         If seen.Count = 0 Then
+                                             seen.Add($"{s.C1NumericEdit2.Text} {s.C1NumericEdit2.Enabled} {s.HttpProxy.Text} {s.HttpProxy.Enabled} {s.C1NumericEdit1.Text} {s.dtpSchedule2.Value:HH:mm} {s.chkMaterials.Checked}")
+                                             s.EnableSpeedLimit.Checked = True
+                                             s.ManualProxyConfig.Checked = True
+                                             s.C1NumericEdit1.Text = "-4"
+                                             seen.Add($"{s.C1NumericEdit2.Enabled} {s.HttpProxy.Enabled} {s.ProxyPort.Enabled} {s.C1NumericEdit1.Text}")
+                                             s.BeginInvoke(New Action(AddressOf s.btnExceptions.PerformClick))
+                                         ElseIf seen.Count = 3 Then
+                                             s.chkDarkTheme.Checked = True
+                                             s.chkDebug.Checked = True
+                                             Return Closes(f, "btnSave")
+                                         End If
+                                         Return True
+                                     End Function)
+            Click(frm.ribSettings)
+        End Using
+        Assert.That(seen, [Is].EqualTo({"500 False proxy.local False 3 02:30 True", "True True True 0", "Birch"}))
+        Dim sent = Requests(4)
+        Assert.That(sent, [Is].EqualTo({"GetSettings", "SaveSettings", "Register " & My.Computer.Name, "GetData"}))
+        Assert.That(service.Saved("EnterpriseExceptions"), [Is].EqualTo("12|40"))
+        Assert.That(service.Saved("CatalogRetention"), [Is].EqualTo("0"))
+        Assert.That(service.Saved("EnableSpeedLimit") & service.Saved("SpeedLimit") & service.Saved("ManualProxyConfig"), [Is].EqualTo("True500True"))
+        Assert.That(service.Saved.Keys, Has.Member("MemoryCacheSize").And.Member("MaxDownloads").And.Member("CleanupSchedule"))
+        Assert.That(settings.isDarkTheme And settings.isDebug)
+    End Sub
+
+    <Test>
+    Public Sub InstalledCatalogs_RemoveLegacyRevertAndRepair_SendTheTickedIds()
+        Connect()
+        Push()
+        Globals.isLoggedIn = True
+        Dim node = frm.fgAdvanced.Rows.Cast(Of C1.Win.C1FlexGrid.Row)().First(Function(r) r.IsNode AndAlso r.Node.Level = 1).Node
+        node.Checked = C1.Win.C1FlexGrid.CheckEnum.Checked
+        Globals.ds.data_local.Select("ENT_ID='40'")(0)("checkbox") = True
+        Using w As New DialogWatcher()
+            frm.C1DockingTab1.SelectedTab = frm.tabData
+            frm.btnRepairData.PerformClick()
+            Assert.That(frm.C1DockingTab1.SelectedTab, [Is].SameAs(frm.tabBasic))
+            frm.C1DockingTab1.SelectedTab = frm.tabAdvanced
+            frm.SetToLegacyToolStripMenuItem.PerformClick()
+            frm.RevertLegacyToolStripMenuItem.PerformClick()
+            frm.btnRemove.PerformClick()
+            Assert.That(frm.c1Ribbon1.Enabled, [Is].False)
+            Assert.That(w.Seen, Has.Count.EqualTo(4))
+        End Using
+        Assert.That(Requests(4), [Is].EqualTo({"RepairData 40", "SetCatalogStatus 345;346 4", "SetCatalogStatus 345;346 0", "RemoveCatalogs 12;345;Chairs|12;346;Desks False"}))
+    End Sub
+
+    <Test>
+    Public Sub UpdateQueue_StartSendsTheQueueWithItsSchema_CancelStopsAndClearsTheProgress()
+        Connect()
+        Push("347;40;Tables;Birch;;New")
+        Globals.isLoggedIn = True
+        Using w As New DialogWatcher()
+            frm.btnStart2.PerformClick()
+            Assert.That(frm.btnStart2.Text & frm.c1Ribbon1.Enabled.ToString & frm.SmoothProgressBar1.Visible.ToString, [Is].EqualTo(" CancelFalseTrue"))
+            Assert.That(Requests(1), [Is].EqualTo({"Download"}))
+            Dim got As New DataSet
+            got.ReadXmlSchema(New IO.StringReader(service.Downloaded(1)))
+            got.ReadXml(New IO.StringReader(service.Downloaded(0)))
+            Assert.That(got.Tables("STATUS").Rows.Cast(Of DataRow)().Select(Function(r) $"{r("CAT_ID")} {r("ENT_ID")} {r("status")}"), [Is].EqualTo({"347 40 New"}))
+
+            Dim status = Globals.ds.status.Copy()
+            status.Rows(0)("status") = "Downloading"
+            status.Rows(0)("PROGRESS") = "40"
+            frm.ReadStatus(status)
+            frm.btnStart2.PerformClick()
+            Assert.That(w.Seen, Has.Count.EqualTo(2))
+        End Using
+        Assert.That(Requests(2)(1), [Is].EqualTo("CancelDownload"))
+        Assert.That(frm.btnStart2.Text & frm.c1Ribbon1.Enabled.ToString & frm.SmoothProgressBar1.Visible.ToString, [Is].EqualTo(" StartTrueFalse"))
     End Sub
 End Class

@@ -123,9 +123,9 @@ Public Class ErrorReportFormTests
     End Sub
 
     <Test>
-    Public Sub Send_WithTheWebHostDownShowsTheError()
-        If Not StandIns.StartedHost Then Assert.Ignore("The web host was started outside the tests; it stays up.")
-        StandIns.StopWebHost()
+    Public Sub Send_WhenTheWebHostCannotBeReachedShowsTheError()
+        Dim proxy As IWebProxy = WebRequest.DefaultWebProxy
+        WebRequest.DefaultWebProxy = New WebProxy("127.0.0.1", FreePort()) ' the way to the web host is down
         Try
             Using watcher As New DialogWatcher(), form As New ErrorReportForm()
                 form.ShowForm("Main", "Program.vb", "42", "ProjectNotify")
@@ -134,7 +134,7 @@ Public Class ErrorReportFormTests
                 Assert.That(watcher.Seen(0), Does.Not.Contain("Report Sent").And.Contain("refused"))
             End Using
         Finally
-            StandIns.StartWebHost()
+            WebRequest.DefaultWebProxy = proxy
         End Try
     End Sub
 

@@ -2,17 +2,17 @@ Imports System.IO
 Imports Microsoft.Win32
 
 ' Sets the machine up as start.sh does (hosts entries, trusted certificate, web host stand-in on ports 80 and 443)
-' and writes the registration values that the installer writes. Stops the web host again if it started it.
+' and writes the registration values that the installer writes.
 <SetUpFixture>
 Public Class StandIns
     Public Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
     Public Shared ReadOnly Posts As String = Path.Combine(Root, "stubs", "WebHost", "posts")
-    Public Shared StartedHost As Boolean
 
     <OneTimeSetUp>
     Public Sub SetUp()
-        StartedHost = Not IsListening()
-        StartWebHost()
+        Using p As Process = Start("bash", "start.sh webhost", Root)
+            p.WaitForExit()
+        End Using
         Directory.CreateDirectory(Posts)
         Dim rk As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\LanleVel\Registration")
         For Each pair In {"First Name|Ada", "Last Name|Lovelace", "City|London", "State|LDN", "Zip|W1", "Country|UK", "Business Phone|555-0100", "Email|ada@example.org"}
@@ -20,34 +20,6 @@ Public Class StandIns
         Next
         rk.Close()
     End Sub
-
-    <OneTimeTearDown>
-    Public Sub TearDown()
-        If StartedHost Then StopWebHost()
-    End Sub
-
-    Public Shared Sub StartWebHost()
-        Using p As Process = Start("bash", "start.sh webhost", Root)
-            p.WaitForExit()
-        End Using
-    End Sub
-
-    Public Shared Sub StopWebHost()
-        Using p As Process = Process.GetProcessById(CInt(File.ReadAllText(Path.Combine(Root, "stubs", "WebHost", "webhost.pid"))))
-            p.Kill()
-            p.WaitForExit()
-        End Using
-    End Sub
-
-    Public Shared Function IsListening() As Boolean
-        Try
-            Using c As New Net.Sockets.TcpClient("127.0.0.1", 443)
-                Return True
-            End Using
-        Catch
-            Return False
-        End Try
-    End Function
 
     ''' <summary>Starts a program; env holds name, value, name, value...</summary>
     Public Shared Function Start(file As String, args As String, dir As String, ParamArray env() As String) As Process

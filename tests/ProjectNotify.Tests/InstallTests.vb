@@ -22,10 +22,12 @@ Public Class InstallTests
         work = Path.Combine(Path.GetTempPath(), "InstallTests-" & Guid.NewGuid().ToString("N"))
         msilog = Path.Combine(work, "msiexec.log")
         Directory.CreateDirectory(Path.Combine(work, "server"))
-        ' Process.Start("msiexec.exe") runs the stand-in from the working directory.
-        Environment.CurrentDirectory = Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", "..", "stubs", "msiexec", "bin", "Debug")
+        ' Process.Start("msiexec.exe") runs the stand-in (copied beside the tests) from the working directory.
+        Environment.CurrentDirectory = TestContext.CurrentContext.TestDirectory
         Environment.SetEnvironmentVariable("MSIEXEC_LOG", msilog)
         If File.Exists(PNDLLog.Log.LogFile) Then File.Delete(PNDLLog.Log.LogFile)
+        settings.Reset()
+        settings.UpdateRequired = False
         settings.isFirstUse = False
         settings.Mode = "Standard"
         settings.AdminTools = False
@@ -49,8 +51,10 @@ Public Class InstallTests
     ''' <summary>Shows frmMain (its Load runs startpn) and waits for the grids.</summary>
     Private Sub Load()
         frm = New frmMain
-        frm.Show()
-        Assert.That(DialogWatcher.WaitFor(Function() Loaded(Nothing), 60), "grids loaded")
+        Using w As New DialogWatcher()
+            frm.Show()
+            Assert.That(DialogWatcher.WaitFor(Function() Loaded(Nothing), 60), String.Join(vbLf, w.Seen))
+        End Using
     End Sub
 
     Private Function Loaded(before As DataTable) As Boolean

@@ -58,7 +58,7 @@ Public Class MenuTests
     End Function
 
     Private Function Ticked() As String()
-        Return frm.MFGGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) CBool(r.Cells("Checkbox").Value)).Select(Function(r) r.Cells("Manufacturer").Value & "|" & r.Cells("Category").Value).ToArray()
+        Return frm.MFGGrid.Rows.Cast(Of DataGridViewRow)().Where(Function(r) CBool(r.Cells("Checkbox").Value)).Select(Function(r) CStr(r.Cells("Manufacturer").Value & "|" & r.Cells("Category").Value)).ToArray()
     End Function
 
     Private Sub Tick(ParamArray keys As String())
@@ -102,7 +102,7 @@ Public Class MenuTests
     <Test>
     Public Sub EditAndContextMenus_TickTheRowsTheyName()
         Load()
-        Dim all As String() = frm.MFGGrid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells("Manufacturer").Value & "|" & r.Cells("Category").Value).ToArray()
+        Dim all As String() = frm.MFGGrid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("Manufacturer").Value & "|" & r.Cells("Category").Value)).ToArray()
         frm.mnuClearAll.PerformClick()
         Assert.That(Ticked(), [Is].Empty)
         frm.mnuSelectAllCats.PerformClick()

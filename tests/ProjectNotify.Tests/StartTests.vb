@@ -6,6 +6,12 @@ Public Class StartTests
 
     Private ReadOnly settings As Settings = Settings.Default
 
+    ''' <summary>Saved settings, as startpn's upgradeusersettings may reload them.</summary>
+    <SetUp>
+    Public Sub FreshSettings()
+        settings.Reset()
+    End Sub
+
     ''' <summary>Status and the colour CellFormatting gives it, per row, as "NAME|Category|Status|Colour".</summary>
     Private Shared Function Rows(grid As DataGridView, name As String, category As String) As String()
         Dim colour As Color
@@ -22,19 +28,20 @@ Public Class StartTests
     <Test>
     Public Sub Start_ShowsLoadingInTheTrayThenListsDataAndSoftwareWithStatusesAndColours()
         settings.isFirstUse = False
+        settings.Save()
         Using w As New DialogWatcher(), main As New frmMain()
             main.Show()
             Assert.That(main.NotifyIcon1.Text, [Is].EqualTo("Loading..."))
             Assert.That(main.NotifyIcon1.Visible)
-            Assert.That(DialogWatcher.WaitFor(Function() main.NotifyIcon1.Text = "ProjectNotify", 60), "loaded")
+            Assert.That(DialogWatcher.WaitFor(Function() main.NotifyIcon1.Text = "ProjectNotify", 60), String.Join(vbLf, w.Seen))
 
             Assert.That(Rows(main.MFGGrid, "Manufacturer", "Category"), [Is].EquivalentTo({
                 "ACME SEATING|Catalogs|UPDATE REQUIRED|Red", "ACME SEATING SYMBOLS|Symbols|Currently Updated|Green",
-                "BOLT TABLES|Catalogs|Currently Updated|Green", "BOLT TABLES SYMBOLS|Symbols|Not Installed|0",
-                "CRUX STORAGE|Catalogs|Not Installed|0", "OLDCO CABINETS|Catalogs|Legacy|Gray"}))
+                "BOLT TABLES|Catalogs|Currently Updated|Green", "BOLT TABLES SYMBOLS|Symbols|Not Installed|ControlText",
+                "CRUX STORAGE|Catalogs|Not Installed|ControlText", "OLDCO CABINETS|Catalogs|Legacy|Gray"}))
             Assert.That(main.MFGGrid.Rows(0).Cells("Manufacturer").Value, [Is].EqualTo("ACME SEATING"), "updates first, ticked")
             Assert.That(Rows(main.SWGrid, "Name", ""), [Is].EquivalentTo({
-                "SPACE PLANNER||UPDATE REQUIRED|Red", "PROJECTNOTIFY||Currently Updated|Green", "TECH TOOLS||Not Installed|0"}))
+                "SPACE PLANNER||UPDATE REQUIRED|Red", "PROJECTNOTIFY||Currently Updated|Green", "TECH TOOLS||Not Installed|ControlText"}))
             Assert.That({main.DataTab.Text, main.SWTab.Text}, [Is].EqualTo({"Manufacturer Data (1)", "Software (1)"}))
             Assert.That(w.Seen, [Is].Empty)
         End Using
@@ -43,6 +50,7 @@ Public Class StartTests
     <Test>
     Public Sub FirstUse_ShowsTheSetupWizardAndSkipsTheLoad_TheNextStartLoads()
         settings.isFirstUse = True
+        settings.Save()
         Dim wizards As Integer = 0
         Using w As New DialogWatcher(Function(f)
                                          If TypeOf f IsNot frmFirstUse Then Return False
@@ -53,13 +61,12 @@ Public Class StartTests
             Using first As New frmMain()
                 first.Show()
                 Assert.That(wizards, [Is].EqualTo(1))
-                Assert.That(first.bgwrkLoadData.IsBusy, [Is].False, "no load")
+                Assert.That(DialogWatcher.WaitFor(Function() first.MFGGrid.DataSource IsNot Nothing, 3), [Is].False, "no load")
                 Assert.That(settings.isFirstUse, [Is].False)
             End Using
             Using nextStart As New frmMain()
                 nextStart.Show()
-                Assert.That(nextStart.bgwrkLoadData.IsBusy, "loads")
-                Assert.That(DialogWatcher.WaitFor(Function() nextStart.NotifyIcon1.Text = "ProjectNotify", 60))
+                Assert.That(DialogWatcher.WaitFor(Function() nextStart.MFGGrid.RowCount > 0, 60), "loads")
             End Using
             Assert.That(wizards, [Is].EqualTo(1))
         End Using

@@ -61,8 +61,7 @@ Module Globals
     Public mychannel As String = ""
     ''' <summary>
     ''' Returns an empty string when the SquirrelURL file is missing, and UpdateApp then skips
-    ''' updating. The file text is used exactly as read, so any trailing newline stays part of the
-    ''' URL.
+    ''' updating.
     ''' </summary>
     Private Function GetUpdateURL() As String
         Dim UpdateUrl As String = ""
@@ -70,7 +69,7 @@ Module Globals
         Dim filename As String = String.Format("{0}\SquirrelURL", appfolder)
 
         If IO.File.Exists(filename) Then
-            UpdateUrl = IO.File.ReadAllText(filename)
+            UpdateUrl = IO.File.ReadAllText(filename).Trim()
         Else
             logger.Error(String.Format("{0} missing from the directory. Cannot update application.", filename))
         End If

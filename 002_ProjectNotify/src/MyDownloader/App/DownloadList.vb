@@ -67,8 +67,8 @@ Public Class DownloadList
     Private Sub RefreshItems()
         For Each item As ListViewItem In lvwDownloads.Items
             Dim d As Downloader = CType(item.Tag, Downloader)
-            item.SubItems(1).Text = If(d.FileSize < 0, "", (d.FileSize \ 1024).ToString("N0") & " KB")
-            item.SubItems(2).Text = (d.Transfered \ 1024).ToString("N0") & " KB"
+            item.SubItems(1).Text = If(d.FileSize < 0, "", (d.FileSize / 1024).ToString("N1") & " KB")
+            item.SubItems(2).Text = (d.Transfered / 1024).ToString("N1") & " KB"
             item.SubItems(3).Text = d.Progress.ToString("0") & "%"
             item.SubItems(4).Text = If(d.IsWorking, (d.Rate / 1024).ToString("0.0") & " KB/s", "")
             item.SubItems(5).Text = d.State.ToString()

@@ -1,6 +1,5 @@
 Imports System.IO
 
-
 Namespace MyDownloader.App
 Public Class clsCommon
     Private Shared ReadOnly loglock As New Object

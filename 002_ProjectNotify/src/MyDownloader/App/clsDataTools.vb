@@ -7,13 +7,18 @@ Namespace MyDownloader.App
 ''' </summary>
 Public Class clsDataTools
 
+    ''' <summary>The installed-catalog INI file of a grid category: Catalogs or Symbols.</summary>
+    Public Shared Function InstalledINI(ByVal category As String) As String
+        Return If(category = "Symbols", clsVars.pscad & "\PSSymbolsInstalled.ini", clsVars.pscat & "\PSCatalogsInstalled.ini")
+    End Function
+
     ''' <summary>
     ''' Convert Catalog to Legacy: each ticked, installed catalog keeps its entry as [code_LEGACY]
     ''' named "... - LEGACY", which the server does not list, so it is no longer updated and the
     ''' manufacturer's current catalog can be installed beside it.
     ''' </summary>
     Public Shared Sub MakeLegacy()
-        Dim ini As String = clsVars.pscat & "\PSCatalogsInstalled.ini"
+        Dim ini As String = InstalledINI("Catalogs")
         Dim blocks As List(Of List(Of String)) = clsCommon.ReadINIBlocks(ini)
         Dim converted As Integer = 0
         For Each drow As DataRow In frmMain.maintable.Select("Checkbox = True AND Category = 'Catalogs' AND Status <> 'Not Installed' AND Status <> 'Legacy'")
@@ -61,7 +66,7 @@ Public Class clsDataTools
     ''' <summary>Remove Selected Manufacturer(s): drops the ticked rows' sections from their installed-catalog INI file.</summary>
     Public Shared Sub RemoveMfgs(ByVal rows() As DataRow)
         For Each drow As DataRow In rows
-            Dim ini As String = If(CStr(drow("Category")) = "Symbols", clsVars.pscad & "\PSSymbolsInstalled.ini", clsVars.pscat & "\PSCatalogsInstalled.ini")
+            Dim ini As String = InstalledINI(CStr(drow("Category")))
             Dim blocks As List(Of List(Of String)) = clsCommon.ReadINIBlocks(ini)
             If blocks.RemoveAll(Function(b) String.Equals(clsCommon.INISection(b), CStr(drow("mfg")), StringComparison.OrdinalIgnoreCase)) > 0 Then
                 clsCommon.WriteINIBlocks(ini, blocks)

@@ -15,6 +15,7 @@ Public Class frmFirstUse
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.StartPosition = FormStartPosition.CenterScreen
         Me.AutoSize = True
+        Me.AutoSizeMode = AutoSizeMode.GrowAndShrink
         Me.AcceptButton = btnOK
         Me.CancelButton = btnCancel
         cboMode.Items.AddRange({"Standard", "Client", "Server"})

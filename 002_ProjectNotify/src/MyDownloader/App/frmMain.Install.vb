@@ -50,7 +50,7 @@ Partial Public Class frmMain
         Else
             clsCommon.WriteErrorLog("Download failed - " & e.Downloader.LocalFile, e.Downloader.LastError.ToString)
         End If
-        If totaldls > 0 Then lblProgress.Text = String.Format("Done: {0}%", Math.Max(0, totaldls - DownloadManager.Instance.Downloads.Count) * 100 \ totaldls)
+        If totaldls > 0 Then lblProgress.Text = String.Format("Done: {0}%", (totaldls - DownloadManager.Instance.Downloads.Count) * 100 \ totaldls)
         InstallNext()
     End Sub
 

@@ -13,8 +13,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuSortCats_Click(sender As Object, e As EventArgs) Handles mnuSortCats.Click, mnuSortSyms.Click
-        Dim ini As String = If(sender Is mnuSortSyms, pscad & "\PSSymbolsInstalled.ini", pscat & "\PSCatalogsInstalled.ini")
-        clsDataTools.SortINI(ini)
+        clsDataTools.SortINI(clsDataTools.InstalledINI(If(sender Is mnuSortSyms, "Symbols", "Catalogs")))
         MsgBox(CType(sender, ToolStripItem).Text.Replace("Sort ", "") & " sorted.", MsgBoxStyle.Information, appname)
     End Sub
 
@@ -22,7 +21,7 @@ Partial Public Class frmMain
         Dim syms As Boolean = sender Is ExportSymbolsCatalogListToolStripMenuItem
         Dim sfd As New SaveFileDialog With {.Filter = "csv files (*.csv)|*.csv|All files (*.*)|*.*", .Title = "Save CSV File", .FileName = If(syms, "ProjectSymbols Catalogs.csv", "ProjectSpec Catalogs.csv")}
         If sfd.ShowDialog = DialogResult.OK Then
-            clsFile.subExportDGVToCSV(sfd.FileName, clsDataTools.INIGrid(If(syms, pscad & "\PSSymbolsInstalled.ini", pscat & "\PSCatalogsInstalled.ini")), False, ",")
+            clsFile.subExportDGVToCSV(sfd.FileName, clsDataTools.INIGrid(clsDataTools.InstalledINI(If(syms, "Symbols", "Catalogs"))), False, ",")
         End If
     End Sub
 
