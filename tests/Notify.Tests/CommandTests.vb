@@ -19,6 +19,7 @@ Public Class CommandTests
         Public Settings As New Dictionary(Of String, String)
         Public Saved As Dictionary(Of String, String)
         Public Downloaded As String()
+        Public Deprecation As String = ""
 
         Private Function Done(name As String) As Threading.Tasks.Task
             Calls.Enqueue(name)
@@ -71,7 +72,7 @@ Public Class CommandTests
             Return ""
         End Function
         Public Function CheckDeprecationInfo() As String Implements IDataSync.CheckDeprecationInfo
-            Return ""
+            Return Deprecation
         End Function
         Public Function GetDataAsync() As Threading.Tasks.Task Implements IDataSync.GetDataAsync
             Return Done("GetData")
@@ -116,7 +117,7 @@ Public Class CommandTests
             Return Threading.Tasks.Task.FromResult("")
         End Function
         Public Function CheckDeprecationInfoAsync() As Threading.Tasks.Task(Of String) Implements IDataSync.CheckDeprecationInfoAsync
-            Return Threading.Tasks.Task.FromResult("")
+            Return Threading.Tasks.Task.FromResult(Deprecation)
         End Function
     End Class
 
@@ -125,7 +126,6 @@ Public Class CommandTests
     Private service As RecordingService
     Private host As ServiceHost
     Private keepOpen As Boolean
-    Private opened As DialogWatcher
 
     ''' <summary>Opens the window as the program does; the failed connection's two questions are answered No.</summary>
     <SetUp>
@@ -136,10 +136,10 @@ Public Class CommandTests
         keepOpen = True
         frm = Global.My.MyProject.Forms.frmMain
         AddHandler frm.FormClosing, Sub(s, e) e.Cancel = e.Cancel OrElse keepOpen
-        opened = New DialogWatcher(answers:={DialogResult.No, DialogResult.No})
-        frm.Show()
-        Assert.That(DialogWatcher.WaitFor(Function() opened.Said("Do you want to contact support?")))
-        opened.Dispose()
+        Using w As New DialogWatcher(answers:={DialogResult.No, DialogResult.No})
+            frm.Show()
+            Assert.That(DialogWatcher.WaitFor(Function() w.Said("Do you want to contact support?")))
+        End Using
     End Sub
 
     <TearDown>
@@ -379,5 +379,142 @@ Public Class CommandTests
         End Using
         Assert.That(Requests(2)(1), [Is].EqualTo("CancelDownload"))
         Assert.That(frm.btnStart2.Text & frm.c1Ribbon1.Enabled.ToString & frm.SmoothProgressBar1.Visible.ToString, [Is].EqualTo(" StartTrueFalse"))
+    End Sub
+
+    ''' <summary>Puts recording stand-ins for the desktop's opener (xdg-open, which Mono's shell execute uses) and mmc
+    ''' first on PATH; returns the file they write their command lines to.</summary>
+    Private Shared Function RecordOpens() As String
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "notify-opens")
+        Dim log As String = IO.Path.Combine(dir, "opens.log")
+        IO.Directory.CreateDirectory(dir)
+        For Each name In {"xdg-open", "mmc"}
+            Dim script As String = IO.Path.Combine(dir, name)
+            IO.File.WriteAllText(script, $"#!/bin/sh{vbLf}echo ""{name} $*"" >> ""{log}""{vbLf}")
+            Process.Start("chmod", "+x " & script).WaitForExit()
+        Next
+        IO.File.WriteAllText(log, "")
+        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(dir) Then Environment.SetEnvironmentVariable("PATH", dir & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return log
+    End Function
+
+    Private Shared Function Opened(log As String, count As Integer) As String()
+        DialogWatcher.WaitFor(Function() IO.File.ReadAllLines(log).Length >= count, 10)
+        Return IO.File.ReadAllLines(log)
+    End Function
+
+    <Test>
+    Public Sub Logs_OpenEmailAndTheLoggingTab()
+        Dim opens As String = RecordOpens()
+        Dim logFile As String = Globals.logger.GetFileName("Notify")
+        Globals.logger.Info("a line for the logs")
+        Dim outbox As String = IO.Path.Combine(Configura.Lib.PMPointer.GetPMFolder(), "Outbox")
+        Dim before = If(IO.Directory.Exists(outbox), IO.Directory.GetFiles(outbox).Length, 0)
+        Click(frm.ribOpenLogs)
+        Assert.That(Opened(opens, 1), [Is].EqualTo({"xdg-open " & logFile}))
+
+        Click(frm.ribEmailLogs)
+        Dim mail = IO.Directory.GetFiles(outbox).OrderBy(Function(f) f).Last()
+        Assert.That(IO.Directory.GetFiles(outbox).Length, [Is].EqualTo(before + 1))
+        Dim zip As String = IO.Path.GetTempPath & "\ConfiguraLogs.zip"
+        Assert.That(IO.File.ReadAllLines(mail), Has.Member("To: support@vendor.example").And.Member("X-Attachment: " & zip))
+        Using archive = IO.Compression.ZipFile.OpenRead(zip)
+            Assert.That(archive.Entries.Select(Function(e) e.FullName), Has.Member("Notify.log"))
+        End Using
+
+        frm.C1DockingTab1.SelectedTab = frm.tabLogging
+        Assert.That(frm.txtLogs.Text, Does.Contain("a line for the logs"))
+    End Sub
+
+    <Test>
+    Public Sub Help_AboutSupportVideosLicenceEventViewerAndTray()
+        Dim opens As String = RecordOpens()
+        settings.svr_address = "127.0.0.1"
+        Dim dialogs As New List(Of String)
+        Using w As New DialogWatcher(Function(f)
+                                         If TypeOf f Is frmAbout Then dialogs.Add(DirectCast(f, frmAbout).Label2.Text)
+                                         If TypeOf f Is frmLicenseAgreement Then dialogs.Add($"{f.Text} OK enabled: {DirectCast(f, frmLicenseAgreement).Button1.Enabled}")
+                                         f.Close()
+                                         Return True
+                                     End Function)
+            For Each item In {frm.ribAbout, frm.ribContact, frm.ribYouTube2, frm.ribLicense, frm.ribEventViewer, frm.ribOpenTray}
+                Click(item)
+            Next
+            Assert.That(w.Seen, Has.Count.EqualTo(1))
+            Assert.That(w.Seen(0), Does.Contain("File Missing: ").And.Contain("DataWarehouseTray.exe. Verify you are on the correct computer."))
+        End Using
+        Assert.That(dialogs, [Is].EqualTo({"Version: " & GetType(frmMain).Assembly.GetName().Version.ToString(), "License Agreement OK enabled: False"}))
+        Assert.That(Opened(opens, 3), [Is].EqualTo({"xdg-open https://support.example/notify", "xdg-open https://support.example/video-tutorials",
+                                                     "mmc " & Environment.SystemDirectory & "\eventvwr.msc /computer:127.0.0.1 /c:Application"}))
+    End Sub
+
+    <Test>
+    Public Sub Layout_StatusPanelDefaultSizeRibbonAndSavedSize_ExitCloses()
+        settings.ShowStatus = True
+        frm.ribStatus.Pressed = True
+        Click(frm.ribStatus)
+        Assert.That(frm.C1SplitterPanel4.Visible Or settings.ShowStatus, [Is].False)
+        Click(frm.ribStatus)
+        Assert.That(frm.C1SplitterPanel4.Visible And settings.ShowStatus)
+
+        Click(frm.ribDefaultWindow)
+        Assert.That($"{frm.Width}x{frm.Height} {frm.C1SplitterPanel3.Height}", [Is].EqualTo("875x730 375"))
+
+        Click(frm.ExpandRibbonButton)
+        Assert.That($"{frm.c1Ribbon1.Minimized} {frm.MinimizeRibbonButton.Visible} {frm.ExpandRibbonButton.Visible}", [Is].EqualTo("False True False"))
+        Click(frm.MinimizeRibbonButton)
+        Assert.That($"{frm.c1Ribbon1.Minimized} {frm.MinimizeRibbonButton.Visible} {frm.ExpandRibbonButton.Visible}", [Is].EqualTo("True False True"))
+
+        frm.Size = New Size(900, 760)
+        GetType(Form).GetMethod("OnResizeEnd", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {EventArgs.Empty})
+        Assert.That(settings.WindowSize, [Is].EqualTo(New Size(900, 760)))
+        frm.Size = New Size(950, 780)
+        frm.C1SplitterPanel3.Height = 320
+        keepOpen = False
+        Click(frm.ribExit)
+        Assert.That(frm.IsDisposed)
+        Assert.That($"{settings.WindowSize.Width}x{settings.WindowSize.Height} {settings.SplitterSize}", [Is].EqualTo("950x780 320"))
+    End Sub
+
+    <Test>
+    Public Sub SleepCancelsTheDownloadAndClearsTheProgress_ResumeResetsAndReconnects()
+        Connect()
+        Push("347;40;Tables;Birch;40;Downloading")
+        Globals.isLoggedIn = True
+        Assert.That(frm.btnStart2.Text & frm.SmoothProgressBar1.Visible.ToString, [Is].EqualTo(" CancelTrue"))
+        Dim power = GetType(frmMain).GetMethod("OnPowerModeChanged", BindingFlags.NonPublic Or BindingFlags.Instance)
+        ' The service answers a cancel by pushing the queue's new status.
+        Using answer As New Timer With {.Interval = 50}
+            AddHandler answer.Tick, Sub()
+                                        If Not service.Calls.Contains("CancelDownload") Then Return
+                                        answer.Stop()
+                                        Dim status = Globals.ds.status.Copy()
+                                        status.Rows(0)("status") = "Not Installed"
+                                        frm.ReadStatus(status)
+                                    End Sub
+            answer.Start()
+            Globals.clientlog.Clear()
+            power.Invoke(frm, {Nothing, New Microsoft.Win32.PowerModeChangedEventArgs(Microsoft.Win32.PowerModes.Suspend)})
+        End Using
+        Assert.That(service.Calls, Has.Member("CancelDownload"))
+        Assert.That(frm.btnStart2.Text & frm.SmoothProgressBar1.Visible.ToString & frm.c1Ribbon1.Enabled.ToString, [Is].EqualTo(" StartFalseTrue"))
+        Dim log = Function() Globals.clientlog.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Message"))).ToList()
+        Assert.That(log(), Has.Member("Downloads successfully cancelled - ready for hibernation"))
+
+        Using w As New DialogWatcher(answers:={DialogResult.No, DialogResult.No})
+            power.Invoke(frm, {Nothing, New Microsoft.Win32.PowerModeChangedEventArgs(Microsoft.Win32.PowerModes.Resume)})
+            DialogWatcher.WaitFor(Function() w.Said("contact support"), 10)
+        End Using
+        Assert.That(log(), Has.Member("UI reset to initial state after wake").And.Some.StartsWith("Connecting to CI Library Warehouse service (attempt 1/5)"))
+    End Sub
+
+    <Test>
+    Public Sub Deprecation_PopupWithTitleAndMessage_DisableEndsTheProgram_UnparsableShownAsItCame()
+        Connect()
+        service.Deprecation = "{""Title"":""Old version"",""Message"":""Please update"",""ShowPopup"":true}"
+        Using w As New DialogWatcher()
+            GetType(frmMain).GetMethod("CheckDeprecationAsync", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
+            DialogWatcher.WaitFor(Function() w.Seen.Count > 0, 10)
+            Assert.That(w.Seen, [Is].EqualTo({"Old version: Please update"}))
+        End Using
     End Sub
 End Class

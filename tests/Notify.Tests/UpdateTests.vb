@@ -117,7 +117,7 @@ Public Class UpdateTests
             ' The upgrade window lives for a moment: its names are gathered on a thread of their own.
             Dim watch As New Threading.Thread(Sub()
                                                   While Not done
-                                                      For Each n In WindowNames("--name ""Updating|%|^[0-9.]+$""")
+                                                      For Each n In WindowNames($"--pid {first.Id} --name ""Updating|%|^[0-9.]+$""")
                                                           seen(n) = True
                                                       Next
                                                   End While
@@ -168,7 +168,7 @@ Public Class UpdateTests
         Dim log = Path.Combine(root, "ProgramData", "LanLevel", "ProjectNotify", "Logs", "Notify.log")
         Using notify = Start(exe, "")
             Try
-                Assert.That(DialogWatcher.WaitFor(Function() File.Exists(log) AndAlso WindowNames("--onlyvisible --name ^Enterprises$").Any(), 60), "the main window opens")
+                Assert.That(DialogWatcher.WaitFor(Function() File.Exists(log) AndAlso WindowNames($"--onlyvisible --pid {notify.Id} --name ^Enterprises$").Any(), 60), "the main window opens")
                 Assert.That(File.ReadAllText(log), Does.Contain(root & "/app-1.0.0\SquirrelURL missing from the directory. Cannot update application."))
                 Assert.That(notify.HasExited, [Is].False)
             Finally
