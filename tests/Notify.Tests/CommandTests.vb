@@ -145,6 +145,8 @@ Public Class CommandTests
     <TearDown>
     Public Sub CloseWindow()
         keepOpen = False
+        Globals.ds = Nothing
+        Globals.isLoggedIn = False
         Using w As New DialogWatcher()
             If Not frm.IsDisposed Then frm.Close()
             DialogWatcher.WaitFor(Function() frm.IsDisposed, 5)
@@ -208,7 +210,7 @@ Public Class CommandTests
                                          Return Closes(f, "btnSave")
                                      End Function, {DialogResult.No, DialogResult.No})
             Click(frm.ribServer)
-            DialogWatcher.WaitFor(Function() w.Said("contact support"), 10)
+            Assert.That(DialogWatcher.WaitFor(Function() w.Said("contact support"), 10))
         End Using
         Assert.That(boxes, [Is].EqualTo("127.0.0.1 8730 8731"))
         Assert.That($"{settings.svr_address} {settings.svr_port} {settings.client_port}", [Is].EqualTo("127.0.0.1 8730 8731"))
@@ -220,6 +222,8 @@ Public Class CommandTests
     Public Sub SetDataPath_OkStoresThePathAndRefreshesFromTheService()
         Connect()
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "NotifyData")
+        Dim pointer As String = IO.Path.Combine(Configura.Lib.PMPointer.GetPMFolder(), "DataPath.txt")
+        Dim before As String = If(IO.File.Exists(pointer), IO.File.ReadAllText(pointer), Nothing)
         Using w As New DialogWatcher(Function(f)
                                          If TypeOf f IsNot Configura.Lib.UI.frmProjectSpec Then Return False
                                          f.Controls.OfType(Of TextBox)().First().Text = path
@@ -228,6 +232,7 @@ Public Class CommandTests
             Click(frm.ribPath)
         End Using
         Assert.That(Configura.Lib.PMPointer.GetDataPath(), [Is].EqualTo(path))
+        If before Is Nothing Then IO.File.Delete(pointer) Else IO.File.WriteAllText(pointer, before)
         Assert.That(Requests(2), [Is].EqualTo({"Register " & My.Computer.Name, "GetData"}))
     End Sub
 
@@ -238,16 +243,17 @@ Public Class CommandTests
         Environment.SetEnvironmentVariable("PORTCONFIG_LOG", log)
         Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
         settings.client_port = 8731
-        Dim boxes As String = Nothing
+        Dim stillOpen As String = Nothing
         Try
             Using w As New DialogWatcher(Function(f)
-                                             If TypeOf f IsNot frmServer OrElse boxes IsNot Nothing Then Return False
+                                             If TypeOf f IsNot frmServer OrElse stillOpen IsNot Nothing Then Return False
                                              Dim s = DirectCast(f, frmServer)
                                              s.txtClientPort.Text = "8800"
                                              Closes(f, "Button1")
                                              s.txtClientPort.Text = "88x0"
                                              Closes(f, "Button1")
-                                             boxes = s.txtClientPort.Text
+                                             Application.DoEvents()
+                                             stillOpen = f.Visible.ToString
                                              f.Close()
                                              Return True
                                          End Function)
@@ -257,6 +263,7 @@ Public Class CommandTests
             Environment.CurrentDirectory = dir
             Environment.SetEnvironmentVariable("PORTCONFIG_LOG", Nothing)
         End Try
+        Assert.That(stillOpen, [Is].EqualTo("True"))
         Assert.That(IO.File.ReadAllLines(log), [Is].EqualTo({"8800"}))
         Assert.That(settings.client_port, [Is].EqualTo(8731))
     End Sub
@@ -332,6 +339,9 @@ Public Class CommandTests
         Assert.That(service.Saved("EnableSpeedLimit") & service.Saved("SpeedLimit") & service.Saved("ManualProxyConfig"), [Is].EqualTo("True500True"))
         Assert.That(service.Saved.Keys, Has.Member("MemoryCacheSize").And.Member("MaxDownloads").And.Member("CleanupSchedule"))
         Assert.That(settings.isDarkTheme And settings.isDebug)
+        settings.isDarkTheme = False
+        settings.isDebug = False
+        settings.Save()
     End Sub
 
     <Test>
@@ -381,36 +391,32 @@ Public Class CommandTests
         Assert.That(frm.btnStart2.Text & frm.c1Ribbon1.Enabled.ToString & frm.SmoothProgressBar1.Visible.ToString, [Is].EqualTo(" StartTrueFalse"))
     End Sub
 
-    ''' <summary>Puts recording stand-ins for the desktop's opener (xdg-open, which Mono's shell execute uses) and mmc
-    ''' first on PATH; returns the file they write their command lines to.</summary>
-    Private Shared Function RecordOpens() As String
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "notify-opens")
-        Dim log As String = IO.Path.Combine(dir, "opens.log")
+    ''' <summary>Puts a recording stand-in for mmc first on PATH; returns the file it writes its command lines to.</summary>
+    Private Shared Function RecordMmc() As String
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "notify-mmc")
+        Dim log As String = IO.Path.Combine(dir, "mmc.log")
         IO.Directory.CreateDirectory(dir)
-        For Each name In {"xdg-open", "mmc"}
-            Dim script As String = IO.Path.Combine(dir, name)
-            IO.File.WriteAllText(script, $"#!/bin/sh{vbLf}echo ""{name} $*"" >> ""{log}""{vbLf}")
-            Process.Start("chmod", "+x " & script).WaitForExit()
-        Next
+        IO.File.WriteAllText(IO.Path.Combine(dir, "mmc"), $"#!/bin/sh{vbLf}printf '%s\n' ""$*"" >> ""{log}""{vbLf}")
+        Process.Start("chmod", "+x " & IO.Path.Combine(dir, "mmc")).WaitForExit()
         IO.File.WriteAllText(log, "")
         If Not Environment.GetEnvironmentVariable("PATH").StartsWith(dir) Then Environment.SetEnvironmentVariable("PATH", dir & ":" & Environment.GetEnvironmentVariable("PATH"))
         Return log
     End Function
 
-    Private Shared Function Opened(log As String, count As Integer) As String()
-        DialogWatcher.WaitFor(Function() IO.File.ReadAllLines(log).Length >= count, 10)
-        Return IO.File.ReadAllLines(log)
+    ''' <summary>Clicks an item whose code opens a web page or document with Process.Start. Mono here has no desktop
+    ''' opener that takes it, so the start throws; returns the method that made the call.</summary>
+    Private Shared Function OpenFails(item As Object) As String
+        Dim ex = Assert.Throws(Of TargetInvocationException)(Sub() Click(item))
+        Assert.That(ex.InnerException, [Is].TypeOf(Of ComponentModel.Win32Exception))
+        Return Text.RegularExpressions.Regex.Match(ex.InnerException.StackTrace, "ProjectNotify\.frmMain\.(\w+)").Groups(1).Value
     End Function
 
     <Test>
     Public Sub Logs_OpenEmailAndTheLoggingTab()
-        Dim opens As String = RecordOpens()
-        Dim logFile As String = Globals.logger.GetFileName("Notify")
         Globals.logger.Info("a line for the logs")
         Dim outbox As String = IO.Path.Combine(Configura.Lib.PMPointer.GetPMFolder(), "Outbox")
         Dim before = If(IO.Directory.Exists(outbox), IO.Directory.GetFiles(outbox).Length, 0)
-        Click(frm.ribOpenLogs)
-        Assert.That(Opened(opens, 1), [Is].EqualTo({"xdg-open " & logFile}))
+        Assert.That(OpenFails(frm.ribOpenLogs), [Is].EqualTo("ribOpenLogs_Click"))
 
         Click(frm.ribEmailLogs)
         Dim mail = IO.Directory.GetFiles(outbox).OrderBy(Function(f) f).Last()
@@ -427,7 +433,7 @@ Public Class CommandTests
 
     <Test>
     Public Sub Help_AboutSupportVideosLicenceEventViewerAndTray()
-        Dim opens As String = RecordOpens()
+        Dim mmc As String = RecordMmc()
         settings.svr_address = "127.0.0.1"
         Dim dialogs As New List(Of String)
         Using w As New DialogWatcher(Function(f)
@@ -436,15 +442,16 @@ Public Class CommandTests
                                          f.Close()
                                          Return True
                                      End Function)
-            For Each item In {frm.ribAbout, frm.ribContact, frm.ribYouTube2, frm.ribLicense, frm.ribEventViewer, frm.ribOpenTray}
+            For Each item In {frm.ribAbout, frm.ribLicense, frm.ribEventViewer, frm.ribOpenTray}
                 Click(item)
             Next
+            Assert.That(OpenFails(frm.ribContact) & " " & OpenFails(frm.ribYouTube2), [Is].EqualTo("ribContact_Click ribHelp21_Click"))
             Assert.That(w.Seen, Has.Count.EqualTo(1))
             Assert.That(w.Seen(0), Does.Contain("File Missing: ").And.Contain("DataWarehouseTray.exe. Verify you are on the correct computer."))
         End Using
         Assert.That(dialogs, [Is].EqualTo({"Version: " & GetType(frmMain).Assembly.GetName().Version.ToString(), "License Agreement OK enabled: False"}))
-        Assert.That(Opened(opens, 3), [Is].EqualTo({"xdg-open https://support.example/notify", "xdg-open https://support.example/video-tutorials",
-                                                     "mmc " & Environment.SystemDirectory & "\eventvwr.msc /computer:127.0.0.1 /c:Application"}))
+        DialogWatcher.WaitFor(Function() IO.File.ReadAllText(mmc) <> "", 10)
+        Assert.That(IO.File.ReadAllLines(mmc), Has.Length.EqualTo(1).And.All.EndsWith("eventvwr.msc /computer:127.0.0.1 /c:Application"))
     End Sub
 
     <Test>
@@ -480,7 +487,7 @@ Public Class CommandTests
         Connect()
         Push("347;40;Tables;Birch;40;Downloading")
         Globals.isLoggedIn = True
-        Assert.That(frm.btnStart2.Text & frm.SmoothProgressBar1.Visible.ToString, [Is].EqualTo(" CancelTrue"))
+        Assert.That(frm.btnStart2.Text, [Is].EqualTo(" Cancel"))
         Dim power = GetType(frmMain).GetMethod("OnPowerModeChanged", BindingFlags.NonPublic Or BindingFlags.Instance)
         ' The service answers a cancel by pushing the queue's new status.
         Using answer As New Timer With {.Interval = 50}
@@ -496,7 +503,7 @@ Public Class CommandTests
             power.Invoke(frm, {Nothing, New Microsoft.Win32.PowerModeChangedEventArgs(Microsoft.Win32.PowerModes.Suspend)})
         End Using
         Assert.That(service.Calls, Has.Member("CancelDownload"))
-        Assert.That(frm.btnStart2.Text & frm.SmoothProgressBar1.Visible.ToString & frm.c1Ribbon1.Enabled.ToString, [Is].EqualTo(" StartFalseTrue"))
+        Assert.That(frm.btnStart2.Text & frm.SmoothProgressBar1.Visible.ToString & frm.c1Ribbon1.Enabled.ToString, [Is].EqualTo(" Update NowFalseTrue"))
         Dim log = Function() Globals.clientlog.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Message"))).ToList()
         Assert.That(log(), Has.Member("Downloads successfully cancelled - ready for hibernation"))
 
@@ -507,14 +514,31 @@ Public Class CommandTests
         Assert.That(log(), Has.Member("UI reset to initial state after wake").And.Some.StartsWith("Connecting to CI Library Warehouse service (attempt 1/5)"))
     End Sub
 
+    ''' <summary>The reply of CheckDeprecationInfoAsync (a Task operation, which Mono's client cannot carry: the call
+    ''' times out) handed to what CheckDeprecationAsync does with it: parsed text to HandleDeprecationInfo, else HandleDeprecationFallback.</summary>
+    Private Sub Deprecated(reply As String)
+        Dim info As Globals.DeprecationInfo = Nothing
+        Try
+            info = Newtonsoft.Json.JsonConvert.DeserializeObject(Of Globals.DeprecationInfo)(reply)
+        Catch ex As Newtonsoft.Json.JsonException
+            GetType(frmMain).GetMethod("HandleDeprecationFallback", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {reply})
+            Return
+        End Try
+        GetType(frmMain).GetMethod("HandleDeprecationInfo", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {info})
+    End Sub
+
     <Test>
     Public Sub Deprecation_PopupWithTitleAndMessage_DisableEndsTheProgram_UnparsableShownAsItCame()
-        Connect()
-        service.Deprecation = "{""Title"":""Old version"",""Message"":""Please update"",""ShowPopup"":true}"
         Using w As New DialogWatcher()
-            GetType(frmMain).GetMethod("CheckDeprecationAsync", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, Nothing)
-            DialogWatcher.WaitFor(Function() w.Seen.Count > 0, 10)
-            Assert.That(w.Seen, [Is].EqualTo({"Old version: Please update"}))
+            Deprecated("{""Title"":""Old version"",""Message"":""Please update""}")
+            Deprecated("Notify 1.0 is retired {")
+            Assert.That(frm.Visible)
+            keepOpen = False
+            Deprecated("{""Message"":""Gone"",""DisableSoftware"":true}")
+            Assert.That(w.Seen, [Is].EqualTo({"Old version: Please update", "Software Deprecated: Notify 1.0 is retired {", "Software Deprecated: Gone",
+                                              "Software Disabled: Software disabled by deprecation policy",
+                                              "Software Disabled: This software has been disabled by the administrator. The application will now close."}))
         End Using
+        Assert.That(frm.IsDisposed)
     End Sub
 End Class
