@@ -47,6 +47,7 @@ Public Class CallbackTests
         settings.isLicenseAgreed = True
         settings.group_installed = False
         settings.group_data_bycat = False
+        settings.isDebug = False
         settings.Save()
         Globals.isLoggedIn = True
         frm = New ConnectedForm
