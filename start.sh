@@ -35,7 +35,7 @@ case "$prog" in
   Notify) exe=002_ProjectNotify/src/bin/Debug/Notify.exe ;;
   ProjectNotify) exe=002_ProjectNotify/src/bin/Debug/ProjectNotify.exe
     # The installer and the data installs write these INI files (%ProgramData%, /usr/share under Mono); samples stand in.
-    [ -f /usr/share/LanleVel/PMVersions.ini ] || cp -r tests/ProjectNotify.Tests/ProgramData/LanleVel /usr/share/ ;;
+    [ -f /usr/share/LanleVel/PMVersions.ini ] || cp -r stubs/ProgramData/LanleVel /usr/share/ ;;
   webhost) exit 0 ;;
   ErrorReportExample) exe=001_ErrorReporting/example/bin/Debug/ErrorReportExample.exe
     # The installer writes the registration key that the report dialog reads; an empty one stands in for it.

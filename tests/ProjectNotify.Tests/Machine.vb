@@ -12,7 +12,7 @@ Public Class Machine
         Using p As Process = Process.Start(New ProcessStartInfo("bash", "start.sh webhost") With {.UseShellExecute = False, .WorkingDirectory = Root})
             p.WaitForExit()
         End Using
-        Dim data As String = Path.Combine(Root, "tests", "ProjectNotify.Tests", "ProgramData", "LanleVel")
+        Dim data As String = Path.Combine(Root, "stubs", "ProgramData", "LanleVel")
         For Each f As String In Directory.GetFiles(data, "*.ini", SearchOption.AllDirectories)
             Dim target As String = Path.Combine(LanleVel, f.Substring(data.Length + 1))
             Directory.CreateDirectory(Path.GetDirectoryName(target))
