@@ -51,6 +51,10 @@ Public Class DownloadManager
     End Sub
 
     Public Sub PauseAll()
+        ' Every working download is told to stop before any is waited for, so none runs on to its end meanwhile.
+        For Each d As Downloader In Downloads.Where(Function(x) x.IsWorking)
+            d.State = DownloaderState.Pausing
+        Next
         For Each d As Downloader In Downloads
             d.Pause()
         Next
