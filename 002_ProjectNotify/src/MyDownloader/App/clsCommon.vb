@@ -27,31 +27,18 @@ Public Class clsCommon
     ''' ignore case, and a missing file, section or key gives sDefault.
     ''' </summary>
     Public Shared Function ReadINI(ByVal INIFile As String, ByVal Section As String, ByVal Key As String, ByVal sDefault As String) As String
-        If Not File.Exists(INIFile) Then Return sDefault
-        Dim insection As Boolean = False
-        For Each line As String In File.ReadAllLines(INIFile)
-            line = line.Trim()
-            If line.StartsWith("[") And line.EndsWith("]") Then
-                insection = String.Equals(line.Substring(1, line.Length - 2).Trim(), Section, StringComparison.OrdinalIgnoreCase)
-            ElseIf insection And line.Contains("=") Then
-                Dim eq As Integer = line.IndexOf("="c)
-                If String.Equals(line.Substring(0, eq).Trim(), Key, StringComparison.OrdinalIgnoreCase) Then
-                    Return line.Substring(eq + 1).Trim().Trim(""""c)
-                End If
-            End If
-        Next
-        Return sDefault
+        Return INIValue(INIBlock(ReadINIBlocks(INIFile), Section), Key, sDefault)
     End Function
 
     ''' <summary>Writes one value of an INI file, adding the file, section or key when missing.</summary>
     Public Shared Sub WriteINI(ByVal INIFile As String, ByVal Section As String, ByVal Key As String, ByVal Value As String)
         Dim blocks As List(Of List(Of String)) = ReadINIBlocks(INIFile)
-        Dim block As List(Of String) = blocks.Find(Function(b) String.Equals(INISection(b), Section, StringComparison.OrdinalIgnoreCase))
+        Dim block As List(Of String) = INIBlock(blocks, Section)
         If block Is Nothing Then
             block = New List(Of String) From {"[" & Section & "]"}
             blocks.Add(block)
         End If
-        Dim i As Integer = block.FindIndex(1, Function(l) String.Equals(l.Split("="c)(0).Trim(), Key, StringComparison.OrdinalIgnoreCase))
+        Dim i As Integer = block.FindIndex(1, Function(l) IsINIKey(l, Key))
         If i < 0 Then block.Insert(1, Key & "=" & Value) Else block(i) = Key & "=" & Value
         WriteINIBlocks(INIFile, blocks)
     End Sub
@@ -76,6 +63,22 @@ Public Class clsCommon
     Public Shared Function INISection(ByVal block As List(Of String)) As String
         If block.Count = 0 OrElse Not block(0).Trim().StartsWith("[") Then Return ""
         Return block(0).Trim().Trim("["c, "]"c).Trim()
+    End Function
+
+    ''' <summary>The block of a section, Nothing when the file has none; the name ignores case.</summary>
+    Public Shared Function INIBlock(ByVal blocks As List(Of List(Of String)), ByVal Section As String) As List(Of String)
+        Return blocks.Skip(1).FirstOrDefault(Function(b) String.Equals(INISection(b), Section, StringComparison.OrdinalIgnoreCase))
+    End Function
+
+    ''' <summary>A key's value in a section block (quotes trimmed); sDefault when the block or the key is missing.</summary>
+    Public Shared Function INIValue(ByVal block As List(Of String), ByVal Key As String, ByVal sDefault As String) As String
+        Dim line As String = block?.Skip(1).FirstOrDefault(Function(l) l.Contains("=") AndAlso IsINIKey(l, Key))
+        If line Is Nothing Then Return sDefault
+        Return line.Substring(line.IndexOf("="c) + 1).Trim().Trim(""""c)
+    End Function
+
+    Public Shared Function IsINIKey(ByVal line As String, ByVal Key As String) As Boolean
+        Return String.Equals(line.Split("="c)(0).Trim(), Key, StringComparison.OrdinalIgnoreCase)
     End Function
 
     ''' <summary>Stores the data folders where clsVars.GetPaths reads them.</summary>

@@ -23,9 +23,9 @@ Public Class clsDataTools
         Dim converted As Integer = 0
         For Each drow As DataRow In frmMain.maintable.Select("Checkbox = True AND Category = 'Catalogs' AND Status <> 'Not Installed' AND Status <> 'Legacy'")
             Dim code As String = CStr(drow("mfg"))
-            Dim block As List(Of String) = blocks.Find(Function(b) String.Equals(clsCommon.INISection(b), code, StringComparison.OrdinalIgnoreCase))
+            Dim block As List(Of String) = clsCommon.INIBlock(blocks, code)
             If block Is Nothing Then Continue For
-            block.RemoveAll(Function(l) l.Split("="c)(0).Trim().Equals("Name", StringComparison.OrdinalIgnoreCase))
+            block.RemoveAll(Function(l) clsCommon.IsINIKey(l, "Name"))
             block(0) = "[" & code & "_LEGACY]"
             block.Insert(1, "Name=" & CStr(drow("Manufacturer")) & " - LEGACY")
             drow("Manufacturer") = CStr(drow("Manufacturer")) & " - LEGACY"
@@ -45,7 +45,7 @@ Public Class clsDataTools
         Dim blocks As List(Of List(Of String)) = clsCommon.ReadINIBlocks(ini)
         Dim head As List(Of String) = blocks(0)
         blocks.RemoveAt(0)
-        blocks = blocks.OrderBy(Function(b) clsCommon.ReadINI(ini, clsCommon.INISection(b), "Name", clsCommon.INISection(b)), StringComparer.OrdinalIgnoreCase).ToList()
+        blocks = blocks.OrderBy(Function(b) clsCommon.INIValue(b, "Name", clsCommon.INISection(b)), StringComparer.OrdinalIgnoreCase).ToList()
         blocks.Insert(0, head)
         clsCommon.WriteINIBlocks(ini, blocks)
     End Sub
@@ -58,7 +58,7 @@ Public Class clsDataTools
         dgv.Columns.Add("Date", "Date")
         For Each block As List(Of String) In clsCommon.ReadINIBlocks(ini).Skip(1)
             Dim code As String = clsCommon.INISection(block)
-            dgv.Rows.Add(code, clsCommon.ReadINI(ini, code, "Name", code), clsCommon.ReadINI(ini, code, "Date", ""))
+            dgv.Rows.Add(code, clsCommon.INIValue(block, "Name", code), clsCommon.INIValue(block, "Date", ""))
         Next
         Return dgv
     End Function

@@ -1,5 +1,3 @@
-Imports System.IO
-
 Namespace MyDownloader.App
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
@@ -64,14 +62,11 @@ Partial Public Class frmMain
 
     ''' <summary>Adds a Legacy row for each manufacturer installed in the INI file that the server no longer lists.</summary>
     Public Sub DiscontinuedMFG(ByVal inipath As String, ByVal table As DataTable, ByVal category As String)
-        If Not File.Exists(inipath) Then Exit Sub
-        For Each line As String In File.ReadAllLines(inipath)
-            line = line.Trim()
-            If Not (line.StartsWith("[") And line.EndsWith("]")) Then Continue For
-            Dim mfgcode As String = line.Substring(1, line.Length - 2)
+        For Each block As List(Of String) In ReadINIBlocks(inipath).Skip(1)
+            Dim mfgcode As String = INISection(block)
             If table.Select(String.Format("mfg = '{0}' AND Category = '{1}'", mfgcode.Replace("'", "''"), category)).Length > 0 Then Continue For
-            Dim installed As String = GetInstalledDated(mfgcode, inipath)
-            Dim name As String = ReadINI(inipath, mfgcode, "Name", mfgcode)
+            Dim installed As String = INIValue(block, "Date", "")
+            Dim name As String = INIValue(block, "Name", mfgcode)
             table.Rows.Add(False, name.ToUpper, category, installed, "", CompareDates(installed, "", name, category), "", "", "", "", "", "", "", "", "", "", mfgcode, "")
         Next
     End Sub
