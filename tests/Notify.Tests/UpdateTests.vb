@@ -63,10 +63,10 @@ Public Class UpdateTests
     End Function
 
     ''' <summary>A releases folder holding version 2.0.0: a package of the program's files (with the SquirrelURL file it ships) and its RELEASES line.</summary>
-    Private Sub Releases()
+    Private Sub Releases(Optional url As String = Nothing)
         Dim folder = Path.Combine(root, "releases")
         Directory.CreateDirectory(folder)
-        File.WriteAllText(Path.Combine(root, "app-1.0.0", "SquirrelURL"), folder & vbLf)
+        File.WriteAllText(Path.Combine(root, "app-1.0.0", "SquirrelURL"), If(url, folder) & vbLf)
         Dim package = Path.Combine(folder, "Notify-2.0.0-full.nupkg")
         Using zip As New ZipArchive(File.Create(package), ZipArchiveMode.Create)
             For Each f In Directory.GetFiles(Path.Combine(root, "app-1.0.0"))
@@ -105,15 +105,40 @@ Public Class UpdateTests
         Return Nothing
     End Function
 
+    ''' <summary>Serves the releases folder over HTTP, each file in twenty slow parts, so the upgrade window stays up long enough to be seen.</summary>
+    Private Function Serve(folder As String, url As String) As Net.HttpListener
+        Dim listener As New Net.HttpListener()
+        listener.Prefixes.Add(url)
+        listener.Start()
+        Task.Run(Sub()
+                     While listener.IsListening
+                         Try
+                             Dim ctx = listener.GetContext()
+                             Dim data = File.ReadAllBytes(Path.Combine(folder, Path.GetFileName(ctx.Request.Url.AbsolutePath)))
+                             Dim part = Math.Max(1, data.Length \ 20)
+                             ctx.Response.ContentLength64 = data.Length
+                             For i = 0 To data.Length - 1 Step part
+                                 ctx.Response.OutputStream.Write(data, i, Math.Min(part, data.Length - i))
+                                 Threading.Thread.Sleep(100)
+                             Next
+                             ctx.Response.Close()
+                         Catch
+                         End Try
+                     End While
+                 End Sub)
+        Return listener
+    End Function
+
     <Test>
-    Public Sub Start_WithANewerReleaseInTheSquirrelUrlFolder_UpdatesBacksUpSettingsWritesShortcutsAndRestartsIntoIt()
-        Releases()
+    Public Sub Start_WithANewerReleaseAtTheSquirrelUrl_UpdatesBacksUpSettingsWritesShortcutsAndRestartsIntoIt()
+        Dim url = $"http://127.0.0.1:{FreePort()}/"
+        Releases(url)
         Directory.CreateDirectory(Path.GetDirectoryName(UserConfig()))
         File.WriteAllText(UserConfig(), userSettings)
         Dim seen As New Concurrent.ConcurrentDictionary(Of String, Boolean)
         Dim restarted As Process = Nothing
         Dim backedUp, done As Boolean
-        Using first = Start(Path.Combine(root, "app-1.0.0", "Notify.exe"), "")
+        Using host = Serve(Path.Combine(root, "releases"), url), first = Start(Path.Combine(root, "app-1.0.0", "Notify.exe"), "")
             ' The upgrade window lives for a moment: its names are gathered on a thread of their own.
             Dim watch As New Threading.Thread(Sub()
                                                   While Not done

@@ -138,10 +138,4 @@ Public Class ErrorReportFormTests
         End Try
     End Sub
 
-    Public Shared Function FreePort() As Integer
-        Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        FreePort = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-    End Function
 End Class
