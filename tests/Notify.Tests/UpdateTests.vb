@@ -110,22 +110,23 @@ Public Class UpdateTests
         Dim listener As New Net.HttpListener()
         listener.Prefixes.Add(url)
         listener.Start()
-        Task.Run(Sub()
-                     While listener.IsListening
-                         Try
-                             Dim ctx = listener.GetContext()
-                             Dim data = File.ReadAllBytes(Path.Combine(folder, Path.GetFileName(ctx.Request.Url.AbsolutePath)))
-                             Dim part = Math.Max(1, data.Length \ 20)
-                             ctx.Response.ContentLength64 = data.Length
-                             For i = 0 To data.Length - 1 Step part
-                                 ctx.Response.OutputStream.Write(data, i, Math.Min(part, data.Length - i))
-                                 Threading.Thread.Sleep(100)
-                             Next
-                             ctx.Response.Close()
-                         Catch
-                         End Try
-                     End While
-                 End Sub)
+        Dim answer As AsyncCallback = Nothing
+        answer = Sub(result)
+                     Try
+                         Dim ctx = listener.EndGetContext(result)
+                         listener.BeginGetContext(answer, Nothing)
+                         Dim data = File.ReadAllBytes(Path.Combine(folder, Path.GetFileName(ctx.Request.Url.AbsolutePath)))
+                         Dim part = Math.Max(1, data.Length \ 20)
+                         ctx.Response.ContentLength64 = data.Length
+                         For i = 0 To data.Length - 1 Step part
+                             ctx.Response.OutputStream.Write(data, i, Math.Min(part, data.Length - i))
+                             Threading.Thread.Sleep(100)
+                         Next
+                         ctx.Response.Close()
+                     Catch
+                     End Try
+                 End Sub
+        listener.BeginGetContext(answer, Nothing)
         Return listener
     End Function
 
@@ -167,8 +168,7 @@ Public Class UpdateTests
                 Assert.That(seen.Keys, Has.Member("Updating Notify").And.Member("2.0.0").And.Member("1.0.0"))
                 Assert.That(seen.Keys, Has.Some.Match("^(Downloading|Applying|Updating): \d+%$"))
                 Assert.That(Directory.GetFiles(Path.Combine(root, "app-2.0.0")).Select(AddressOf Path.GetFileName), [Is].SupersetOf({"Notify.exe", "Squirrel.dll", "SquirrelURL"}))
-                Assert.That(LinkText(Path.Combine(home, "Desktop", "Notify.lnk")), Does.Contain(root & "\app-2.0.0"))
-                Assert.That(File.Exists(startMenuLink))
+                Assert.That(DialogWatcher.WaitFor(Function() File.Exists(startMenuLink) AndAlso File.Exists(Path.Combine(home, "Desktop", "Notify.lnk")) AndAlso LinkText(Path.Combine(home, "Desktop", "Notify.lnk")).Contains(root & "\app-2.0.0")), "shortcuts written for app-2.0.0")
                 ' The restarted program finds nothing newer and restores the backup, once: the backup is gone afterwards.
                 Assert.That(DialogWatcher.WaitFor(Function() Not File.Exists(Backup())), "backup restored")
                 Assert.That(File.ReadAllText(UserConfig()), [Is].EqualTo(userSettings))
