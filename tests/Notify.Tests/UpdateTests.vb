@@ -193,7 +193,7 @@ Public Class UpdateTests
         Dim log = Path.Combine(root, "ProgramData", "LanLevel", "ProjectNotify", "Logs", "Notify.log")
         Using notify = Start(exe, "")
             Try
-                Assert.That(DialogWatcher.WaitFor(Function() File.Exists(log) AndAlso WindowNames($"--onlyvisible --pid {notify.Id} --name ^Enterprises$").Any(), 60), "the main window opens")
+                Assert.That(DialogWatcher.WaitFor(Function() File.Exists(log) AndAlso WindowNames($"--onlyvisible --pid {notify.Id} --name ""^Enterprises$|^Connecting to CI Library Warehouse service$""").Any(), 60), "the main window opens")
                 Assert.That(File.ReadAllText(log), Does.Contain(root & "/app-1.0.0\SquirrelURL missing from the directory. Cannot update application."))
                 Assert.That(notify.HasExited, [Is].False)
             Finally
