@@ -315,7 +315,8 @@ Public Class MenuTests
             frm.mnuGuide.PerformClick()
             frm.TechToolsToolStripMenuItem.PerformClick()
             Assert.That(DialogWatcher.WaitFor(Function() File.Exists(opened) AndAlso File.ReadAllLines(opened).Length = 2, 10))
-            Assert.That(File.ReadAllLines(opened), [Is].EqualTo({Path.Combine(work, "http://www.lanlevel.example/downloads/documents/ProjectNotify%20Manual.pdf"), techTools}))
+            ' The two programs start at once, so their lines may come in either order.
+            Assert.That(File.ReadAllLines(opened), [Is].EquivalentTo({Path.Combine(work, "http://www.lanlevel.example/downloads/documents/ProjectNotify%20Manual.pdf"), techTools}))
         Finally
             File.Delete(techTools)
         End Try
