@@ -44,6 +44,7 @@ Public Class InstallTests
             DownloadManager.Instance.RemoveDownload(d)
         Next
         frmMain.q.Clear()
+        Machine.Release(frm)
         frm?.Dispose()
         Directory.Delete(work, True)
     End Sub
@@ -143,6 +144,7 @@ Public Class InstallTests
             Assert.That(DialogWatcher.WaitFor(Function() DownloadManager.Instance.Downloads.Any(Function(d) d.IsWorking)), "downloading")
 
             frm.btnPause.PerformClick()
+            Assert.That(frm.btnPause.Text, [Is].EqualTo("Resume"))
             Assert.That(DownloadManager.Instance.Downloads.Select(Function(d) d.State), [Is].All.Not.EqualTo(DownloaderState.Working))
             DialogWatcher.WaitFor(Function() False, 3)
             Assert.That(DownloadManager.Instance.Downloads.Count, [Is].EqualTo(2), "nothing ends while paused")
@@ -151,9 +153,31 @@ Public Class InstallTests
             frm.btnCancel.PerformClick()
             Assert.That(DialogWatcher.WaitFor(Function() Loaded(before), 60), "reloaded")
             Assert.That(w.Said("Are you sure you want to cancel the update process?"))
+            Assert.That(DownloadManager.Instance.Downloads, [Is].Empty)
+            Assert.That(Installs(), [Is].Empty)
+
+            Tick(frmMain.maintable, "CRUX STORAGE Catalogs")
+            frm.btnUpdate_Click(frm.btnUpdate, EventArgs.Empty)
+            Assert.That({frm.btnPause.Visible, frm.btnPause.Text}, [Is].EqualTo({True, "Pause"}), "the next update")
         End Using
-        Assert.That(DownloadManager.Instance.Downloads, [Is].Empty)
-        Assert.That(Installs(), [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub ResumeAfterPause_FinishesAndInstallsThePausedDownloads()
+        settings.enablelimit = True
+        settings.maxrate = "40"
+        Load()
+        Tick(frmMain.maintable, "ACME SEATING Catalogs", "CRUX STORAGE Catalogs")
+        Using w As New DialogWatcher()
+            Dim before As DataTable = frmMain.maintable
+            frm.btnUpdate_Click(frm.btnUpdate, EventArgs.Empty)
+            Assert.That(DialogWatcher.WaitFor(Function() DownloadManager.Instance.Downloads.Any(Function(d) d.IsWorking)), "downloading")
+            frm.btnPause.PerformClick()
+            frm.btnPause.PerformClick()
+            Assert.That(frm.btnPause.Text, [Is].EqualTo("Pause"))
+            Assert.That(DialogWatcher.WaitFor(Function() Loaded(before), 60), "finished and reloaded")
+        End Using
+        Assert.That(Installs(), Has.Length.EqualTo(2))
     End Sub
 
     <Test>

@@ -19,4 +19,12 @@ Public Class Machine
             File.Copy(f, target, True)
         Next
     End Sub
+
+    ''' <summary>
+    ''' The program has one frmMain per process, which takes the download manager's events while the process lives;
+    ''' a test's window lets go of them when the test ends, as if its process had ended.
+    ''' </summary>
+    Public Shared Sub Release(frm As MyDownloader.App.frmMain)
+        If frm IsNot Nothing Then GetType(MyDownloader.App.frmMain).GetProperty("dlManager", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, Nothing)
+    End Sub
 End Class

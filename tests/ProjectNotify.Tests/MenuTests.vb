@@ -28,6 +28,7 @@ Public Class MenuTests
 
     <TearDown>
     Public Sub Finish()
+        Machine.Release(frm)
         frm?.Dispose()
         Environment.CurrentDirectory = TestContext.CurrentContext.TestDirectory
         Directory.Delete(work, True)
@@ -65,6 +66,17 @@ Public Class MenuTests
         For Each row As DataRow In frmMain.maintable.Rows
             row("Checkbox") = keys.Contains(row("Manufacturer") & "|" & row("Category"))
         Next
+    End Sub
+
+    ''' <summary>Ticks the row with a mouse click, as the user does: the grid holds the tick of its current row as an edit.</summary>
+    Private Sub ClickTick(key As String)
+        frm.Location = Point.Empty
+        Dim row As DataGridViewRow = frm.MFGGrid.Rows.Cast(Of DataGridViewRow)().First(Function(r) r.Cells("Manufacturer").Value & "|" & r.Cells("Category").Value = key)
+        Dim box As Rectangle = frm.MFGGrid.GetCellDisplayRectangle(frm.MFGGrid.Columns("Checkbox").Index, row.Index, False)
+        Dim at As Point = frm.MFGGrid.PointToScreen(New Point(box.X + box.Width \ 2, box.Y + box.Height \ 2))
+        Using click As Process = Process.Start("xdotool", String.Format("mousemove {0} {1} click 1", at.X, at.Y))
+            Assert.That(DialogWatcher.WaitFor(Function() click.HasExited AndAlso CBool(row.Cells("Checkbox").EditedFormattedValue), 10), key & " ticked")
+        End Using
     End Sub
 
     Private Shared Function Sections(ini As String) As String()
@@ -144,6 +156,7 @@ Public Class MenuTests
                 Assert.That(Shown().Count(Function(r) (r & "|").Contains(item.Value)), [Is].EqualTo(count), item.Key.Text & " on")
             Next
             frm.mnuShowLegacy.PerformClick()
+            Machine.Release(frm)
             frm.Dispose()
             settings.Reload()
             Load()
@@ -198,14 +211,16 @@ Public Class MenuTests
     End Sub
 
     <Test>
-    Public Sub ConvertToLegacy_KeepsTheTickedCatalogAsALegacyCatalog()
+    Public Sub ConvertToLegacy_KeepsTheTickedCatalogsAsLegacyCatalogs()
         Load()
-        Tick("ACME SEATING|Catalogs")
+        Tick()
+        ClickTick("ACME SEATING|Catalogs")
+        ClickTick("BOLT TABLES|Catalogs")
         Using w As New DialogWatcher()
             frm.ConvertToLegacyCatalogToolStripMenuItem.PerformClick()
-            Assert.That(w.Seen, [Is].EqualTo({"ProjectNotify: 1 catalog(s) converted to legacy."}))
+            Assert.That(w.Seen, [Is].EqualTo({"ProjectNotify: 2 catalog(s) converted to legacy."}))
         End Using
-        Assert.That(Sections(cats), [Is].EqualTo({"[ACME_LEGACY]", "[BOLT]", "[OLDCO]"}))
+        Assert.That(Sections(cats), [Is].EqualTo({"[ACME_LEGACY]", "[BOLT_LEGACY]", "[OLDCO]"}))
         Assert.That(Shown(), Has.Member("ACME SEATING - LEGACY|Catalogs|Legacy"))
         Assert.That(ClickAndReload(frm.mnuRefresh), "reloaded")
         Assert.That(Shown(), Has.Member("ACME SEATING|Catalogs|Not Installed").And.Member("ACME SEATING - LEGACY|Catalogs|Legacy"))
@@ -214,7 +229,8 @@ Public Class MenuTests
     <Test>
     Public Sub RemoveSelectedManufacturers_AsksThenDropsThemFromTheInstalledFiles()
         Load()
-        Tick("BOLT TABLES|Catalogs", "ACME SEATING SYMBOLS|Symbols")
+        Tick("BOLT TABLES|Catalogs")
+        ClickTick("ACME SEATING SYMBOLS|Symbols")
         Using w As New DialogWatcher()
             Assert.That(ClickAndReload(frm.cmsRemoveMfgs), "reloaded")
             Assert.That(w.Seen, [Is].EqualTo({"ProjectNotify: Remove the 2 selected manufacturer(s) from ProjectSpec?"}))

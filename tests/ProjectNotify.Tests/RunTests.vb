@@ -45,6 +45,10 @@ Public Class RunTests
                                          End Function, seconds)
         End Function
 
+        Public Function Seen() As String()
+            SyncLock lines : Return lines.Where(Function(l) l.StartsWith("SEEN ")).ToArray() : End SyncLock
+        End Function
+
         Public Function Ended(Optional seconds As Integer = 60) As Boolean
             Ended = Process.WaitForExit(seconds * 1000)
             If Ended Then Process.WaitForExit()
@@ -58,10 +62,18 @@ Public Class RunTests
 
     <Test>
     Public Sub ServerAnswer911_ShowsTheMessageAndEnds()
-        Dim pn As New Run(ProgramFolder("beta.test"), "")
+        ' A first start without the beta marker passes the setup wizard, so the next start goes on to load the data.
+        Dim folder As String = ProgramFolder()
+        Dim first As New Run(folder, "")
+        Assert.That(first.Said("OPEN frmFirstUse"), "setup wizard")
+        Assert.That(DialogWatcher.WaitFor(Function() Directory.GetFiles(folder, "user.config", SearchOption.AllDirectories).Any(
+                                              Function(f) Text.RegularExpressions.Regex.IsMatch(File.ReadAllText(f), "isFirstUse""[^>]*>\s*<value>False")), 60), "first use saved")
+        first.Stop()
+        File.WriteAllText(Path.Combine(folder, "beta.test"), "")
+        Dim pn As New Run(folder, "")
         Try
             Assert.That(pn.Ended(), "ended")
-            Assert.That(pn.Said("SEEN ProjectNotify: The beta program has ended. Please install the current release of ProjectNotify.", 0))
+            Assert.That(pn.Seen(), [Is].EqualTo({"SEEN ProjectNotify: The beta program has ended. Please install the current release of ProjectNotify."}))
             Assert.That(pn.Said("OPEN MainForm", 0), [Is].False, "no data load")
         Finally
             pn.Stop()

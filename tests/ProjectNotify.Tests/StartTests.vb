@@ -44,6 +44,7 @@ Public Class StartTests
                 "SPACE PLANNER||UPDATE REQUIRED|Red", "PROJECTNOTIFY||Currently Updated|Green", "TECH TOOLS||Not Installed|ControlText"}))
             Assert.That({main.DataTab.Text, main.SWTab.Text}, [Is].EqualTo({"Manufacturer Data (1)", "Software (1)"}))
             Assert.That(w.Seen, [Is].Empty)
+            Machine.Release(main)
         End Using
     End Sub
 
@@ -63,12 +64,42 @@ Public Class StartTests
                 Assert.That(wizards, [Is].EqualTo(1))
                 Assert.That(DialogWatcher.WaitFor(Function() first.MFGGrid.DataSource IsNot Nothing, 3), [Is].False, "no load")
                 Assert.That(settings.isFirstUse, [Is].False)
+                Machine.Release(first)
             End Using
             Using nextStart As New frmMain()
                 nextStart.Show()
                 Assert.That(DialogWatcher.WaitFor(Function() nextStart.MFGGrid.RowCount > 0, 60), "loads")
+                Machine.Release(nextStart)
             End Using
             Assert.That(wizards, [Is].EqualTo(1))
         End Using
+    End Sub
+
+    <Test>
+    Public Sub FirstUse_ClientModeWithoutServerFolder_IsRefusedAndTheWizardStaysOpen()
+        settings.isFirstUse = True
+        settings.Save()
+        Dim server As String = IO.Path.GetTempPath() & "server"
+        Dim presses As Integer = 0, pressing As Boolean
+        ' OK is pressed from the wizard's own message loop, so the message box it may show is answered as usual.
+        Using w As New DialogWatcher(Function(f)
+                                         Dim wizard As frmFirstUse = TryCast(f, frmFirstUse)
+                                         If wizard Is Nothing Or pressing Then Return False
+                                         pressing = True
+                                         wizard.BeginInvoke(Sub()
+                                                                wizard.cboMode.SelectedItem = "Client"
+                                                                wizard.txtServer.Text = If(presses = 0, "", server)
+                                                                presses += 1
+                                                                wizard.btnOK.PerformClick()
+                                                                pressing = False
+                                                            End Sub)
+                                         Return True
+                                     End Function), main As New frmMain()
+            main.Show()
+            Assert.That(w.Seen, [Is].EqualTo({"ProjectNotify: Please enter the server folder."}))
+            Assert.That(presses, [Is].EqualTo(2), "the wizard stayed open for the folder")
+            Machine.Release(main)
+        End Using
+        Assert.That({settings.Mode, settings.Server, CStr(settings.isFirstUse)}, [Is].EqualTo({"Client", server, "False"}))
     End Sub
 End Class

@@ -38,8 +38,11 @@ Public Class clsCommon
             block = New List(Of String) From {"[" & Section & "]"}
             blocks.Add(block)
         End If
-        Dim i As Integer = block.FindIndex(1, Function(l) IsINIKey(l, Key))
-        If i < 0 Then block.Insert(1, Key & "=" & Value) Else block(i) = Key & "=" & Value
+        Dim i As Integer = 1
+        Do While i < block.Count AndAlso Not IsINIKey(block(i), Key)
+            i += 1
+        Loop
+        If i = block.Count Then block.Insert(1, Key & "=" & Value) Else block(i) = Key & "=" & Value
         WriteINIBlocks(INIFile, blocks)
     End Sub
 
@@ -57,7 +60,13 @@ Public Class clsCommon
 
     Public Shared Sub WriteINIBlocks(ByVal INIFile As String, ByVal blocks As List(Of List(Of String)))
         Directory.CreateDirectory(Path.GetDirectoryName(INIFile))
-        File.WriteAllLines(INIFile, blocks.SelectMany(Function(b) b))
+        Using sw As New StreamWriter(INIFile, False)
+            For Each block As List(Of String) In blocks
+                For Each line As String In block
+                    sw.WriteLine(line)
+                Next
+            Next
+        End Using
     End Sub
 
     Public Shared Function INISection(ByVal block As List(Of String)) As String
@@ -67,14 +76,19 @@ Public Class clsCommon
 
     ''' <summary>The block of a section, Nothing when the file has none; the name ignores case.</summary>
     Public Shared Function INIBlock(ByVal blocks As List(Of List(Of String)), ByVal Section As String) As List(Of String)
-        Return blocks.Skip(1).FirstOrDefault(Function(b) String.Equals(INISection(b), Section, StringComparison.OrdinalIgnoreCase))
+        For i As Integer = 1 To blocks.Count - 1
+            If String.Equals(INISection(blocks(i)), Section, StringComparison.OrdinalIgnoreCase) Then Return blocks(i)
+        Next
+        Return Nothing
     End Function
 
     ''' <summary>A key's value in a section block (quotes trimmed); sDefault when the block or the key is missing.</summary>
     Public Shared Function INIValue(ByVal block As List(Of String), ByVal Key As String, ByVal sDefault As String) As String
-        Dim line As String = block?.Skip(1).FirstOrDefault(Function(l) l.Contains("=") AndAlso IsINIKey(l, Key))
-        If line Is Nothing Then Return sDefault
-        Return line.Substring(line.IndexOf("="c) + 1).Trim().Trim(""""c)
+        If block Is Nothing Then Return sDefault
+        For i As Integer = 1 To block.Count - 1
+            If block(i).Contains("=") AndAlso IsINIKey(block(i), Key) Then Return block(i).Substring(block(i).IndexOf("="c) + 1).Trim().Trim(""""c)
+        Next
+        Return sDefault
     End Function
 
     Public Shared Function IsINIKey(ByVal line As String, ByVal Key As String) As Boolean

@@ -25,7 +25,9 @@ Public Class clsDataTools
             Dim code As String = CStr(drow("mfg"))
             Dim block As List(Of String) = clsCommon.INIBlock(blocks, code)
             If block Is Nothing Then Continue For
-            block.RemoveAll(Function(l) clsCommon.IsINIKey(l, "Name"))
+            For i As Integer = block.Count - 1 To 1 Step -1
+                If clsCommon.IsINIKey(block(i), "Name") Then block.RemoveAt(i)
+            Next
             block(0) = "[" & code & "_LEGACY]"
             block.Insert(1, "Name=" & CStr(drow("Manufacturer")) & " - LEGACY")
             drow("Manufacturer") = CStr(drow("Manufacturer")) & " - LEGACY"
@@ -43,10 +45,17 @@ Public Class clsDataTools
     ''' <summary>Sorts the sections of an installed-catalog INI file by manufacturer name, A to Z.</summary>
     Public Shared Sub SortINI(ByVal ini As String)
         Dim blocks As List(Of List(Of String)) = clsCommon.ReadINIBlocks(ini)
-        Dim head As List(Of String) = blocks(0)
-        blocks.RemoveAt(0)
-        blocks = blocks.OrderBy(Function(b) clsCommon.INIValue(b, "Name", clsCommon.INISection(b)), StringComparer.OrdinalIgnoreCase).ToList()
-        blocks.Insert(0, head)
+        ' Each section moves up past the sections whose names sort after its own; equal names keep their order.
+        For i As Integer = 2 To blocks.Count - 1
+            Dim block As List(Of String) = blocks(i)
+            Dim name As String = clsCommon.INIValue(block, "Name", clsCommon.INISection(block))
+            Dim at As Integer = i
+            Do While at > 1 AndAlso String.Compare(clsCommon.INIValue(blocks(at - 1), "Name", clsCommon.INISection(blocks(at - 1))), name, StringComparison.OrdinalIgnoreCase) > 0
+                at -= 1
+            Loop
+            blocks.RemoveAt(i)
+            blocks.Insert(at, block)
+        Next
         clsCommon.WriteINIBlocks(ini, blocks)
     End Sub
 
@@ -56,9 +65,10 @@ Public Class clsDataTools
         dgv.Columns.Add("Code", "Code")
         dgv.Columns.Add("Name", "Name")
         dgv.Columns.Add("Date", "Date")
-        For Each block As List(Of String) In clsCommon.ReadINIBlocks(ini).Skip(1)
-            Dim code As String = clsCommon.INISection(block)
-            dgv.Rows.Add(code, clsCommon.INIValue(block, "Name", code), clsCommon.INIValue(block, "Date", ""))
+        Dim blocks As List(Of List(Of String)) = clsCommon.ReadINIBlocks(ini)
+        For i As Integer = 1 To blocks.Count - 1
+            Dim code As String = clsCommon.INISection(blocks(i))
+            dgv.Rows.Add(code, clsCommon.INIValue(blocks(i), "Name", code), clsCommon.INIValue(blocks(i), "Date", ""))
         Next
         Return dgv
     End Function
@@ -68,7 +78,14 @@ Public Class clsDataTools
         For Each drow As DataRow In rows
             Dim ini As String = InstalledINI(CStr(drow("Category")))
             Dim blocks As List(Of List(Of String)) = clsCommon.ReadINIBlocks(ini)
-            If blocks.RemoveAll(Function(b) String.Equals(clsCommon.INISection(b), CStr(drow("mfg")), StringComparison.OrdinalIgnoreCase)) > 0 Then
+            Dim removed As Boolean = False
+            For i As Integer = blocks.Count - 1 To 1 Step -1
+                If String.Equals(clsCommon.INISection(blocks(i)), CStr(drow("mfg")), StringComparison.OrdinalIgnoreCase) Then
+                    blocks.RemoveAt(i)
+                    removed = True
+                End If
+            Next
+            If removed Then
                 clsCommon.WriteINIBlocks(ini, blocks)
                 clsCommon.WriteLog(String.Format("Removed {0} {1}", drow("Manufacturer"), drow("Category")))
             End If

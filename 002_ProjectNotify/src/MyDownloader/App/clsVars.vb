@@ -91,7 +91,7 @@ Public Class clsVars
             If serverurl.Contains("911") Then
                 Dim srv911 = serverurl.Split(";"c)
                 MsgBox(srv911(1).ToString, MsgBoxStyle.Exclamation, appname)
-                Application.ExitThread()
+                Environment.Exit(0)
             End If
         Catch ex As Exception
             clsCommon.WriteErrorLog("Unable to get PNServer.php", ex.ToString)

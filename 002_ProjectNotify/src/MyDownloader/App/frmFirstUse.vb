@@ -7,7 +7,7 @@ Public Class frmFirstUse
     Friend WithEvents cboMode As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Width = 300}
     Friend WithEvents txtServer As New TextBox With {.Width = 300}
     Friend WithEvents txtDLLocation As New TextBox With {.Width = 300}
-    Friend WithEvents btnOK As New Button With {.Text = "OK", .DialogResult = DialogResult.OK}
+    Friend WithEvents btnOK As New Button With {.Text = "OK"}
     Friend WithEvents btnCancel As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel}
 
     Public Sub New()
@@ -39,7 +39,6 @@ Public Class frmFirstUse
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         If txtServer.Enabled And txtServer.Text = "" Then
             MsgBox("Please enter the server folder.", MsgBoxStyle.Exclamation, clsVars.appname)
-            Me.DialogResult = DialogResult.None
             Exit Sub
         End If
         My.Settings.Mode = CStr(cboMode.SelectedItem)
@@ -47,6 +46,7 @@ Public Class frmFirstUse
         My.Settings.Server = txtServer.Text.TrimEnd("\"c)
         If txtDLLocation.Text <> "" Then My.Settings.dllocation = txtDLLocation.Text.TrimEnd("\"c)
         My.Settings.Save()
+        Me.DialogResult = DialogResult.OK
     End Sub
 End Class
 

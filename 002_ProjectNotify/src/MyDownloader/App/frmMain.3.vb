@@ -284,6 +284,7 @@ Partial Public Class frmMain
 
         If btnPause.Text = "Pause" Then
             MainForm.downloadList1.PauseAll()
+            btnPause.Text = "Resume"
 
             If _Started Then
                 MainForm.downloadList1.StartScheduler(False)
@@ -292,6 +293,7 @@ Partial Public Class frmMain
             If Not _Started Then
                 MainForm.downloadList1.StartScheduler(True)
             End If
+            btnPause.Text = "Pause"
         End If
         Me.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
@@ -340,6 +342,9 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ConvertToLegacyCatalogToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConvertToLegacyCatalogToolStripMenuItem.Click
+        ' The tick on the grid's current row is still an edit: it goes into maintable first.
+        MFGGrid.EndEdit()
+        BindingContext(maintable).EndCurrentEdit()
         clsDataTools.MakeLegacy()
     End Sub
 

@@ -18,6 +18,7 @@ Partial Public Class frmMain
     Public Sub dlbuttons(ByVal downloading As Boolean)
         btnUpdate.Visible = Not downloading
         btnPause.Visible = downloading
+        btnPause.Text = "Pause"
         btnPause.Enabled = downloading
         btnCancel.Visible = downloading
         btnCancel.Enabled = downloading

@@ -8,15 +8,14 @@ Partial Public Class frmMain
     ' Finished downloads come here, on this form's thread, and go on to the install queue q.
     Private WithEvents dlManager As DownloadManager = DownloadManager.Instance
 
-    ' The download manager outlives this form: a disposed form stops taking its downloads.
-    Private Sub frmMain_Disposed(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Disposed
-        dlManager = Nothing
-    End Sub
-
     ' Keeps the list of files of the update that starts in LastDL.txt beside the logs.
     Public Sub CreateLastDL(ByVal files As ArrayList)
         clsFile.CreateFolder(clsVars.logPath)
-        System.IO.File.WriteAllLines(clsVars.logPath & "\LastDL.txt", files.Cast(Of Object).Select(Function(f) CStr(f)).ToArray())
+        Using sw As New System.IO.StreamWriter(clsVars.logPath & "\LastDL.txt", False)
+            For Each f As Object In files
+                sw.WriteLine(CStr(f))
+            Next
+        End Using
     End Sub
 
     Public Function CntUpdates(ByVal table As DataTable) As Integer
@@ -32,7 +31,7 @@ Partial Public Class frmMain
     End Function
 
     Private Sub dlManager_DownloadStarted(ByVal sender As Object, ByVal e As DownloaderEventArgs) Handles dlManager.DownloadStarted
-        Dim rows As New List(Of DataRow)
+        Dim rows As New ArrayList
         For Each cname As String In {"dllink", "dllink2", "dllink3", "dllink4", "dllink5", "dllink6", "dllink7", "dllink8", "dllink9", "dllink10"}
             If maintable.Columns.Contains(cname) Then rows.AddRange(maintable.Select(FileFilter(cname, e.Downloader.LocalFile)))
         Next
@@ -71,7 +70,7 @@ Partial Public Class frmMain
 
     Private Sub bgwrkDataInstall_Next(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles bgwrkDataInstall.RunWorkerCompleted
         ' After the other completion handler has looked at q: the next install starts from the message loop.
-        If q.Count > 0 Then Threading.SynchronizationContext.Current.Post(Sub(x) InstallNext(), Nothing)
+        If q.Count > 0 Then BeginInvoke(New MethodInvoker(AddressOf InstallNext))
     End Sub
 
     Private Sub bgwrkSWInstall_DoWork(ByVal sender As System.Object, ByVal e As DoWorkEventArgs) Handles bgwrkSWInstall.DoWork
@@ -129,37 +128,47 @@ Partial Public Class frmMain
     Private Sub bgwrkDatesINI_DoWork(ByVal sender As System.Object, ByVal e As DoWorkEventArgs) Handles bgwrkDatesINI.DoWork
         Dim dates As String = My.Settings.Server & "\Dates.ini"
         Dim keys() As String = {"CatalogName", "CatalogDate", "CatalogFile", "SymbolsName", "SymbolsDate", "SymbolsFile", "SymbolsFile2", "SymbolsFile3", "SymbolsFile4", "SymbolsFile5", "SymbolsFile6", "SymbolsFile7", "SymbolsFile8", "SymbolsFile9", "SymbolsFile10"}
-        Dim entries As New Dictionary(Of String, Dictionary(Of String, String))
+        ' One row per manufacturer code: the entries already in Dates.ini, then the ticked rows'.
+        Dim entries As New DataTable
+        entries.Columns.Add("mfg")
+        For Each k As String In keys
+            entries.Columns.Add(k)
+        Next
+        entries.PrimaryKey = {entries.Columns("mfg")}
 
         For i As Integer = 1 To CInt(ReadINI(dates, "Data", "NUMENTRIES", "0"))
             Dim mycat As String = ReadINI(dates, "Data", CStr(i), "")
-            entries(mycat) = keys.ToDictionary(Function(k) k, Function(k) ReadINI(dates, mycat, k, ""))
+            If entries.Rows.Find(mycat) Is Nothing Then entries.Rows.Add(mycat)
+            For Each k As String In keys
+                entries.Rows.Find(mycat).Item(k) = ReadINI(dates, mycat, k, "")
+            Next
         Next
 
         For Each drow As DataRow In maintable.Select("Checkbox = True")
             Dim mycat As String = drow.Item("mfg").ToString
             Dim kind As String = If(drow.Item("Category").ToString = "Catalogs", "Catalog", "Symbols")
-            If Not entries.ContainsKey(mycat) Then entries(mycat) = keys.ToDictionary(Function(k) k, Function(k) "")
-            entries(mycat)(kind & "Name") = drow.Item("Manufacturer").ToString
-            entries(mycat)(kind & "Date") = drow.Item("New").ToString
-            entries(mycat)(kind & "File") = System.IO.Path.GetFileName(drow.Item("dllink").ToString)
+            If entries.Rows.Find(mycat) Is Nothing Then entries.Rows.Add(mycat)
+            Dim entry As DataRow = entries.Rows.Find(mycat)
+            entry.Item(kind & "Name") = drow.Item("Manufacturer").ToString
+            entry.Item(kind & "Date") = drow.Item("New").ToString
+            entry.Item(kind & "File") = System.IO.Path.GetFileName(drow.Item("dllink").ToString)
             If kind = "Symbols" Then
                 For x As Integer = 2 To 10
-                    entries(mycat)("SymbolsFile" & x) = System.IO.Path.GetFileName(drow.Item("dllink" & x).ToString)
+                    entry.Item("SymbolsFile" & x) = System.IO.Path.GetFileName(drow.Item("dllink" & x).ToString)
                 Next
             End If
         Next
 
         Using sw As New System.IO.StreamWriter(dates, False)
             sw.WriteLine("[Data]")
-            sw.WriteLine("NUMENTRIES=" & entries.Count)
-            For i As Integer = 0 To entries.Count - 1
-                sw.WriteLine((i + 1) & "=" & entries.Keys(i))
+            sw.WriteLine("NUMENTRIES=" & entries.Rows.Count)
+            For i As Integer = 0 To entries.Rows.Count - 1
+                sw.WriteLine((i + 1) & "=" & entries.Rows(i).Item("mfg").ToString)
             Next
-            For Each entry As KeyValuePair(Of String, Dictionary(Of String, String)) In entries
-                sw.WriteLine("[" & entry.Key & "]")
-                For Each k As String In keys.Where(Function(x) entry.Value(x) <> "")
-                    sw.WriteLine(k & "=" & entry.Value(k))
+            For Each entry As DataRow In entries.Rows
+                sw.WriteLine("[" & entry.Item("mfg").ToString & "]")
+                For Each k As String In keys
+                    If entry.Item(k).ToString <> "" Then sw.WriteLine(k & "=" & entry.Item(k).ToString)
                 Next
             Next
         End Using

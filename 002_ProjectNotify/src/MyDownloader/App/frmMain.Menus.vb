@@ -26,6 +26,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuRemoveMfg_Click(sender As Object, e As EventArgs) Handles mnuRemoveMfg.Click, cmsRemoveMfgs.Click
+        MFGGrid.EndEdit()
+        BindingContext(maintable).EndCurrentEdit()
         Dim rows() As DataRow = maintable.Select("Checkbox = True AND Status <> 'Not Installed'")
         If rows.Length > 0 AndAlso MsgBox(String.Format("Remove the {0} selected manufacturer(s) from ProjectSpec?", rows.Length), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, appname) = MsgBoxResult.Yes Then
             clsDataTools.RemoveMfgs(rows)
