@@ -10,16 +10,20 @@ prog=${1:?program name}; shift
 # Web host stand-in (stubs/WebHost): the code's host names point at 127.0.0.1, Mono trusts its self-signed
 # certificate (one per machine), and it serves stubs/WebHost/www on ports 80 and 443 in the background.
 web=stubs/WebHost cert=${XDG_CONFIG_HOME:-$HOME/.config}/webhost-stand-in
-for h in www.lanlevel.example www.lanlevel.com www.updates.example; do
+hosts="www.lanlevel.example www.lanlevel.com www.updates.example downloads.example"
+for h in $hosts; do
   grep -q "[[:space:]]$h\$" /etc/hosts || echo "127.0.0.1 $h" >>/etc/hosts
 done
-if [ ! -f $cert/webhost.pfx ]; then
+# A certificate without one of the names is made anew; a web host still showing the old one stops.
+san=$(openssl x509 -in $cert/webhost.crt -noout -ext subjectAltName 2>/dev/null || true)
+if [[ $san != *DNS:downloads.example* ]]; then
   mkdir -p $cert
   openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=www.lanlevel.example/O=web host stand-in $(date +%s)" \
-    -addext "subjectAltName=DNS:www.lanlevel.example,DNS:www.lanlevel.com,DNS:www.updates.example" \
+    -addext "subjectAltName=$(echo DNS:$hosts | sed 's/ /,DNS:/g')" \
     -keyout $cert/webhost.key -out $cert/webhost.crt 2>/dev/null
   openssl pkcs12 -export -passout pass:webhost -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1 \
     -inkey $cert/webhost.key -in $cert/webhost.crt -out $cert/webhost.pfx
+  pkill -f "mono $web/bin/Debug/WebHost.exe" && sleep 1 || true
 fi
 cert-sync --quiet --user $cert/webhost.crt
 exec 9>$web/webhost.lock; flock 9   # one start at a time

@@ -2,11 +2,16 @@
 Imports System.Collections.ObjectModel
 
 Namespace C1.Win.C1SplitContainer
-    ''' <summary>A panel of a C1SplitContainer. A panel with Text shows it as a header above its controls.</summary>
+    ''' <summary>
+    ''' A panel of a C1SplitContainer. A panel with Text shows it as a header above its controls, with a close
+    ''' button at the header's right end that raises CloseButtonClick.
+    ''' </summary>
     Public Class C1SplitterPanel
         Inherits Panel
         Private Const HeaderHeight As Integer = 22
         Private _wanted As Integer = -1
+        Private WithEvents _close As Button
+        Public Event CloseButtonClick As EventHandler
         Friend Shown As Boolean = True
         Public Property KeepRelativeSize As Boolean
         Public Property MinHeight As Integer
@@ -31,6 +36,19 @@ Namespace C1.Win.C1SplitContainer
                 Return If(_wanted < 0, MyBase.Height, _wanted)
             End Get
         End Property
+
+        Protected Overrides Sub OnTextChanged(e As EventArgs)
+            MyBase.OnTextChanged(e)
+            If _close IsNot Nothing OrElse String.IsNullOrEmpty(Text) Then Return
+            _close = New Button With {.Text = ChrW(&HD7), .FlatStyle = FlatStyle.Flat, .Size = New Size(HeaderHeight - 4, HeaderHeight - 4),
+                                      .Location = New Point(Width - HeaderHeight + 2, 2), .Anchor = AnchorStyles.Top Or AnchorStyles.Right}
+            _close.FlatAppearance.BorderSize = 0
+            Controls.Add(_close)
+        End Sub
+
+        Private Sub _close_Click(sender As Object, e As EventArgs) Handles _close.Click
+            RaiseEvent CloseButtonClick(Me, EventArgs.Empty)
+        End Sub
 
         Protected Overrides Sub SetVisibleCore(value As Boolean)
             Shown = value

@@ -1,4 +1,4 @@
-' Stand-in for the web hosts www.lanlevel.example, www.lanlevel.com and www.updates.example (hosts entries point
+' Stand-in for the web hosts www.lanlevel.example, www.lanlevel.com, www.updates.example and downloads.example (hosts entries point
 ' them at 127.0.0.1): HTTP on port 80, HTTPS on port 443 with a self-signed certificate (made by start.sh).
 ' Every GET answers with the file <data folder>\<host>\<path>; every POST is stored as a file in the posts
 ' folder and then answered like a GET.

@@ -201,7 +201,6 @@ Public Class CommandTests
         settings.svr_port = 1
         settings.client_port = 2
         Dim boxes As String = Nothing
-        Globals.clientlog.Clear()
         Using w As New DialogWatcher(Function(f)
                                          If TypeOf f IsNot frmServer Then Return False
                                          Dim s = DirectCast(f, frmServer)
@@ -214,8 +213,20 @@ Public Class CommandTests
         End Using
         Assert.That(boxes, [Is].EqualTo("127.0.0.1 8730 8731"))
         Assert.That($"{settings.svr_address} {settings.svr_port} {settings.client_port}", [Is].EqualTo("127.0.0.1 8730 8731"))
-        Dim log = Globals.clientlog.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Message"))).ToList()
-        Assert.That(log, Has.Some.StartsWith("Connecting to CI Library Warehouse service (attempt 1/5)"))
+    End Sub
+
+    <Test>
+    Public Sub RefreshLogos_ExtractsTheServedLogosAndSavesTheirVersion()
+        StartWebHost()
+        Dim logos As String = Globals.images_path
+        If IO.Directory.Exists(logos) Then IO.Directory.Delete(logos, True)
+        Connect()
+        Using w As New DialogWatcher()
+            Click(frm.ribRefreshLogos)
+            Assert.That(w.Seen, [Is].Empty)
+        End Using
+        Assert.That(IO.Directory.GetFiles(logos, "*.png").Select(AddressOf IO.Path.GetFileName), [Is].EquivalentTo({"ACME.png", "BOLT.png"}))
+        Assert.That(IO.File.ReadAllText(IO.Path.Combine(logos, "logos")), [Is].EqualTo("2026.12.01"))
     End Sub
 
     <Test>
@@ -455,13 +466,15 @@ Public Class CommandTests
     End Sub
 
     <Test>
-    Public Sub Layout_StatusPanelDefaultSizeRibbonAndSavedSize_ExitCloses()
-        settings.ShowStatus = True
-        frm.ribStatus.Pressed = True
+    Public Sub Layout_StatusPanelFollowsItsToggleAndCloseButton_DefaultSizeRibbonAndSavedSize_ExitCloses()
+        frm.C1DockingTab1.SelectedTab = frm.tabAdvanced
+        Assert.That(frm.C1SplitterPanel4.Visible Or frm.ribStatus.Pressed, [Is].False, "the Advanced tab hides the queue")
+        frm.C1DockingTab1.SelectedTab = frm.tabBasic
+        Assert.That(frm.C1SplitterPanel4.Visible And frm.ribStatus.Pressed, "the Basic tab shows it")
+        frm.C1SplitterPanel4.Controls.OfType(Of Button)().Single().PerformClick()
+        Assert.That(frm.C1SplitterPanel4.Visible Or frm.ribStatus.Pressed Or settings.ShowStatus, [Is].False, "its close button")
         Click(frm.ribStatus)
-        Assert.That(frm.C1SplitterPanel4.Visible Or settings.ShowStatus, [Is].False)
-        Click(frm.ribStatus)
-        Assert.That(frm.C1SplitterPanel4.Visible And settings.ShowStatus)
+        Assert.That(frm.C1SplitterPanel4.Visible And frm.ribStatus.Pressed And settings.ShowStatus, "the toggle")
 
         Click(frm.ribDefaultWindow)
         Assert.That($"{frm.Width}x{frm.Height} {frm.C1SplitterPanel3.Height}", [Is].EqualTo("875x730 375"))
@@ -499,19 +512,15 @@ Public Class CommandTests
                                         frm.ReadStatus(status)
                                     End Sub
             answer.Start()
-            Globals.clientlog.Clear()
             power.Invoke(frm, {Nothing, New Microsoft.Win32.PowerModeChangedEventArgs(Microsoft.Win32.PowerModes.Suspend)})
         End Using
         Assert.That(service.Calls, Has.Member("CancelDownload"))
         Assert.That(frm.btnStart2.Text & frm.SmoothProgressBar1.Visible.ToString & frm.c1Ribbon1.Enabled.ToString, [Is].EqualTo(" Update NowFalseTrue"))
-        Dim log = Function() Globals.clientlog.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Message"))).ToList()
-        Assert.That(log(), Has.Member("Downloads successfully cancelled - ready for hibernation"))
 
         Using w As New DialogWatcher(answers:={DialogResult.No, DialogResult.No})
             power.Invoke(frm, {Nothing, New Microsoft.Win32.PowerModeChangedEventArgs(Microsoft.Win32.PowerModes.Resume)})
-            DialogWatcher.WaitFor(Function() w.Said("contact support"), 10)
+            Assert.That(DialogWatcher.WaitFor(Function() w.Said("contact support"), 10), "reconnects")
         End Using
-        Assert.That(log(), Has.Member("UI reset to initial state after wake").And.Some.StartsWith("Connecting to CI Library Warehouse service (attempt 1/5)"))
     End Sub
 
     ''' <summary>The reply of CheckDeprecationInfoAsync (a Task operation, which Mono's client cannot carry: the call

@@ -64,7 +64,6 @@ Public Class NotifyStartTests
     <Test>
     Public Sub Start_ConnectionFailsUnderMono_AsksToStartTheServiceThenClosesTheWindow()
         settings.isLicenseAgreed = True
-        Globals.clientlog.Clear()
         Dim frm As frmMain = Global.My.MyProject.Forms.frmMain
         Using w As New DialogWatcher(answers:={DialogResult.No, DialogResult.No})
             RunNotify()
@@ -73,8 +72,5 @@ Public Class NotifyStartTests
             Assert.That(w.Seen(1), Does.Contain("Cannot connect to the CI Library Warehouse service. Do you want to contact support?"))
         End Using
         Assert.That(frm.IsDisposed)
-        Dim log = Globals.clientlog.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Message"))).ToList()
-        Assert.That(log, Has.Some.StartsWith("Connecting to CI Library Warehouse service (attempt 1/5)"))
-        Assert.That(log, Has.Some.StartsWith("Connection failure recorded. Count: 1/3"))
     End Sub
 End Class

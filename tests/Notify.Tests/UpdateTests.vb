@@ -66,7 +66,7 @@ Public Class UpdateTests
     Private Sub Releases(Optional url As String = Nothing)
         Dim folder = Path.Combine(root, "releases")
         Directory.CreateDirectory(folder)
-        File.WriteAllText(Path.Combine(root, "app-1.0.0", "SquirrelURL"), If(url, folder) & vbLf)
+        File.WriteAllText(Path.Combine(root, "app-1.0.0", "SquirrelURL"), If(url, folder))
         Dim package = Path.Combine(folder, "Notify-2.0.0-full.nupkg")
         Using zip As New ZipArchive(File.Create(package), ZipArchiveMode.Create)
             For Each f In Directory.GetFiles(Path.Combine(root, "app-1.0.0"))

@@ -10,9 +10,7 @@ Public Class StandIns
 
     <OneTimeSetUp>
     Public Sub SetUp()
-        Using p As Process = Start("bash", "start.sh webhost", Root)
-            p.WaitForExit()
-        End Using
+        StartWebHost()
         Directory.CreateDirectory(Posts)
         Dim rk As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\LanleVel\Registration")
         For Each pair In {"First Name|Ada", "Last Name|Lovelace", "City|London", "State|LDN", "Zip|W1", "Country|UK", "Business Phone|555-0100", "Email|ada@example.org"}

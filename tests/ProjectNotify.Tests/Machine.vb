@@ -9,9 +9,7 @@ Public Class Machine
 
     <OneTimeSetUp>
     Public Sub SetUp()
-        Using p As Process = Process.Start(New ProcessStartInfo("bash", "start.sh webhost") With {.UseShellExecute = False, .WorkingDirectory = Root})
-            p.WaitForExit()
-        End Using
+        StartWebHost()
         Dim data As String = Path.Combine(Root, "stubs", "ProgramData", "LanleVel")
         For Each f As String In Directory.GetFiles(data, "*.ini", SearchOption.AllDirectories)
             Dim target As String = Path.Combine(LanleVel, f.Substring(data.Length + 1))

@@ -61,7 +61,8 @@ Module Globals
     Public mychannel As String = ""
     ''' <summary>
     ''' Returns an empty string when the SquirrelURL file is missing, and UpdateApp then skips
-    ''' updating.
+    ''' updating. The file text is used exactly as read, so any trailing newline stays part of the
+    ''' URL.
     ''' </summary>
     Private Function GetUpdateURL() As String
         Dim UpdateUrl As String = ""
@@ -69,7 +70,7 @@ Module Globals
         Dim filename As String = String.Format("{0}\SquirrelURL", appfolder)
 
         If IO.File.Exists(filename) Then
-            UpdateUrl = IO.File.ReadAllText(filename).Trim()
+            UpdateUrl = IO.File.ReadAllText(filename)
         Else
             logger.Error(String.Format("{0} missing from the directory. Cannot update application.", filename))
         End If

@@ -1,7 +1,4 @@
 ' The settings the ProjectNotify form reads, in the same settings class as the rest (My.Settings).
-Option Strict On
-Option Explicit On
-
 
 Namespace MyDownloader.App
 

@@ -7,7 +7,7 @@ Module StringExt
         Return Convert.ToInt32(value)
     End Function
 
-    <Runtime.CompilerServices.Extension, Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.AggressiveInlining)>
+    <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.AggressiveInlining)>
     Public Function ToInt64(value As String) As Long
         Return Convert.ToInt64(value)
     End Function

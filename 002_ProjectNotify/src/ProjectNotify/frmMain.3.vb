@@ -445,10 +445,10 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub MainRibbonForm_Load(sender As Object, e As EventArgs) Handles Me.Load
-        UpdateApp()
         ' Runs before anything else reads My.Settings, so the values loaded below are the upgraded
         ' ones.
         UpgradeSettings()
+        UpdateApp()
 
         'Load Special Settings pieces
         LicenseAgreement()
@@ -700,11 +700,11 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private Sub C1SplitterPanel4_VisibleChanged(sender As Object, e As EventArgs)
+    Private Sub C1SplitterPanel4_VisibleChanged(sender As Object, e As EventArgs) Handles C1SplitterPanel4.VisibleChanged
         ribStatus.Pressed = C1SplitterPanel4.Visible
     End Sub
 
-    Private Sub C1SplitterPanel4_CloseButtonClick(sender As Object, e As EventArgs)
+    Private Sub C1SplitterPanel4_CloseButtonClick(sender As Object, e As EventArgs) Handles C1SplitterPanel4.CloseButtonClick
         C1SplitterPanel4.Visible = False
         My.Settings.ShowStatus = False
         My.Settings.Save()

@@ -116,8 +116,9 @@ Partial Public Class frmMain
             ' row. The caller must not hold anything the UI thread is waiting on.
             Invoke(New Action(Of String, EventLogEntryType)(AddressOf AppendStatus), value, status_type)
         Else
-            ' The log gets its columns with the first message.
-            If clientlog.Columns.Count = 0 Then clientlog.Columns.AddRange({New DataColumn("Time", GetType(Date)), New DataColumn("Source"), New DataColumn("Type"), New DataColumn("Message")})
+            ' Messages that arrive before the log grid has its columns are dropped, not queued for
+            ' later.
+            If clientlog.Columns.Count = 0 Then Return
             ' The values go in column order: local time, source, entry type name, then the
             ' message. Reordering the grid's columns means changing this call too.
             clientlog.Rows.Add(DateTime.Now, "Notify", status_type.ToString, value)
