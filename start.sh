@@ -53,5 +53,6 @@ cd "$(dirname "$exe")"
 # ProjectNotify runs on a copy of the runtime that bears its name.
 host=mono
 if [ "$prog" = ProjectNotify ]; then host=./ProjectNotify; cp -u "$(readlink -f "$(command -v mono)")" $host; fi
-if [ -n "${DISPLAY:-}" ]; then exec $host "$(basename "$exe")" "$@"; fi
-exec xvfb-run -a -s "-screen 0 1280x1024x24" $host "$(basename "$exe")" "$@"
+# --debug: the stack traces that the programs show and report name the file and line.
+if [ -n "${DISPLAY:-}" ]; then exec $host --debug "$(basename "$exe")" "$@"; fi
+exec xvfb-run -a -s "-screen 0 1280x1024x24" $host --debug "$(basename "$exe")" "$@"

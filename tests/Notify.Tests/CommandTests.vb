@@ -158,11 +158,7 @@ Public Class CommandTests
 
     ''' <summary>Gives the window a client connected to the recording service, as ConnectToService would.</summary>
     Private Sub Connect()
-        Dim port As Integer
-        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        probe.Start()
-        port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
-        probe.Stop()
+        Dim port As Integer = FreePort()
         service = New RecordingService
         host = New ServiceHost(service)
         Dim address As String = $"net.tcp://localhost:{port}/clp/server"

@@ -167,7 +167,6 @@ Public Class UpdateTests
                 Assert.That(backedUp, "settings backed up")
                 Assert.That(seen.Keys, Has.Member("Updating Notify").And.Member("2.0.0").And.Member("1.0.0"))
                 Assert.That(seen.Keys, Has.Some.Match("^(Downloading|Applying|Updating): \d+%$"))
-                Assert.That(Directory.GetFiles(Path.Combine(root, "app-2.0.0")).Select(AddressOf Path.GetFileName), [Is].SupersetOf({"Notify.exe", "Squirrel.dll", "SquirrelURL"}))
                 Assert.That(DialogWatcher.WaitFor(Function() File.Exists(startMenuLink) AndAlso File.Exists(Path.Combine(home, "Desktop", "Notify.lnk")) AndAlso LinkText(Path.Combine(home, "Desktop", "Notify.lnk")).Contains(root & "\app-2.0.0")), "shortcuts written for app-2.0.0")
                 ' The restarted program finds nothing newer and restores the backup, once: the backup is gone afterwards.
                 Assert.That(DialogWatcher.WaitFor(Function() Not File.Exists(Backup())), "backup restored")

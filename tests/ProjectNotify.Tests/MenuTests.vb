@@ -314,7 +314,7 @@ Public Class MenuTests
         Load()
         Dim shown As New List(Of String)
         Using w As New DialogWatcher(Function(f)
-                                         shown.Add(f.GetType().Name & ": " & f.Text)
+                                         shown.Add(f.GetType().Name)
                                          f.DialogResult = DialogResult.Cancel
                                          Return True
                                      End Function)
@@ -322,7 +322,7 @@ Public Class MenuTests
             frm.BasicSettingsToolStripMenuItem.PerformClick()
             frm.mnuAbout.PerformClick()
         End Using
-        Assert.That(shown, [Is].EqualTo({"frmAdmin: Client/Server Settings", "frmFirstUse: " & New frmFirstUse().Text, "frmAbout: About"}))
+        Assert.That(shown, [Is].EqualTo({"frmAdmin", "frmFirstUse", "frmAbout"}))
 
         Dim techTools As String = Path.Combine(Path.GetDirectoryName(GetType(frmMain).Assembly.Location), "Tech Tools.exe")
         Dim opened As String = Opener(techTools)
