@@ -133,18 +133,22 @@ Public Class InstallTests
         Assert.That(StatusesOf("TECH TOOLS"), [Is].EqualTo({"DOWNLOADING", "INSTALLING", "INSTALLED"}))
     End Sub
 
-    <Test>
-    Public Sub PauseStopsTheDownloads_CancelEmptiesTheListAndReloads()
+    ''' <summary>Update on two ticked catalogs, slowed by the speed limit so they are seen downloading, then Pause.</summary>
+    Private Sub UpdateAndPause()
         settings.enablelimit = True
         settings.maxrate = "20"
         Load()
         Tick(frmMain.maintable, "ACME SEATING Catalogs", "CRUX STORAGE Catalogs")
-        Using w As New DialogWatcher()
-            frm.btnUpdate_Click(frm.btnUpdate, EventArgs.Empty)
-            Assert.That(DialogWatcher.WaitFor(Function() DownloadManager.Instance.Downloads.Any(Function(d) d.IsWorking)), "downloading")
+        frm.btnUpdate_Click(frm.btnUpdate, EventArgs.Empty)
+        Assert.That(DialogWatcher.WaitFor(Function() DownloadManager.Instance.Downloads.Any(Function(d) d.IsWorking)), "downloading")
+        frm.btnPause.PerformClick()
+        Assert.That(frm.btnPause.Text, [Is].EqualTo("Resume"))
+    End Sub
 
-            frm.btnPause.PerformClick()
-            Assert.That(frm.btnPause.Text, [Is].EqualTo("Resume"))
+    <Test>
+    Public Sub PauseStopsTheDownloads_CancelEmptiesTheListAndReloads()
+        Using w As New DialogWatcher()
+            UpdateAndPause()
             Assert.That(DownloadManager.Instance.Downloads.Select(Function(d) d.State), [Is].All.Not.EqualTo(DownloaderState.Working))
             DialogWatcher.WaitFor(Function() False, 3)
             Assert.That(DownloadManager.Instance.Downloads.Count, [Is].EqualTo(2), "nothing ends while paused")
@@ -164,15 +168,9 @@ Public Class InstallTests
 
     <Test>
     Public Sub ResumeAfterPause_FinishesAndInstallsThePausedDownloads()
-        settings.enablelimit = True
-        settings.maxrate = "40"
-        Load()
-        Tick(frmMain.maintable, "ACME SEATING Catalogs", "CRUX STORAGE Catalogs")
         Using w As New DialogWatcher()
+            UpdateAndPause()
             Dim before As DataTable = frmMain.maintable
-            frm.btnUpdate_Click(frm.btnUpdate, EventArgs.Empty)
-            Assert.That(DialogWatcher.WaitFor(Function() DownloadManager.Instance.Downloads.Any(Function(d) d.IsWorking)), "downloading")
-            frm.btnPause.PerformClick()
             frm.btnPause.PerformClick()
             Assert.That(frm.btnPause.Text, [Is].EqualTo("Pause"))
             Assert.That(DialogWatcher.WaitFor(Function() Loaded(before), 60), "finished and reloaded")
