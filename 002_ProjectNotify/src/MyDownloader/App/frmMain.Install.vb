@@ -139,8 +139,9 @@ Partial Public Class frmMain
         For i As Integer = 1 To CInt(ReadINI(dates, "Data", "NUMENTRIES", "0"))
             Dim mycat As String = ReadINI(dates, "Data", CStr(i), "")
             If entries.Rows.Find(mycat) Is Nothing Then entries.Rows.Add(mycat)
+            Dim entry As DataRow = entries.Rows.Find(mycat)
             For Each k As String In keys
-                entries.Rows.Find(mycat).Item(k) = ReadINI(dates, mycat, k, "")
+                entry.Item(k) = ReadINI(dates, mycat, k, "")
             Next
         Next
 
