@@ -22,23 +22,30 @@ Public Class Form1
 
 	Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 		Dim customerclient As System.Net.WebClient
-		Dim urlAddress As String = "http://www.lanlevel.example/downloads/software/ProjectNotify.msi"
+		Dim urlAddress As String = "https://www.lanlevel.example/downloads/software/ProjectNotify.msi"
 		Dim localFile As String = "ProjectNotify.msi"
 
         If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\beta.test") Then
-            urlAddress = "http://www.lanlevel.example/downloads/software/Beta/ProjectNotify.msi"
+            urlAddress = "https://www.lanlevel.example/downloads/software/Beta/ProjectNotify.msi"
         End If
 
         If System.IO.File.Exists(My.Application.Info.DirectoryPath & "\betalocal.test") Then
-            urlAddress = "http://www.lanlevel.example/downloads/software/Beta/ProjectNotify.msi"
+            urlAddress = "https://www.lanlevel.example/downloads/software/Beta/ProjectNotify.msi"
         End If
 
         customerclient = New System.Net.WebClient()
-        customerclient.DownloadFile(New Uri(urlAddress), IO.Path.GetTempPath() & "\" & localFile)
+        Using customerclient
+            customerclient.DownloadFile(New Uri(urlAddress), IO.Path.GetTempPath() & "\" & localFile)
+        End Using
         System.Windows.Forms.Application.DoEvents()
 	End Sub
 
 	Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+		If e.Error IsNot Nothing Then
+			MsgBox("ProjectNotify could not be downloaded: " & e.Error.Message, MsgBoxStyle.Critical)
+			System.Windows.Forms.Application.Exit()
+			Return
+		End If
 		Dim updateRealm As New Process()
 		updateRealm.StartInfo.FileName = "msiexec.exe"
 		updateRealm.StartInfo.Arguments = "/fvomus """ & IO.Path.GetTempPath() & "\ProjectNotify.msi"" REINSTALL=ALL REINSTALLMODE=vomus MSIENFORCEUPGRADECOMPONENTRULES=1"

@@ -42,4 +42,20 @@ Public Class PnupdateTests
 
         Assert.That(File.ReadAllBytes(Path.Combine(temp, "ProjectNotify.msi")), [Is].EqualTo(File.ReadAllBytes(Path.Combine(Software, "Beta", "ProjectNotify.msi"))))
     End Sub
+
+    <Test>
+    Public Sub Pnupdate_WhenTheDownloadFailsSaysSoAndStartsNoMsiexec()
+        Dim folder As String = StandIns.NewFolder()
+        For Each name In {"pnupdate.exe", "msiexec.exe"}
+            File.Copy(Path.Combine(TestContext.CurrentContext.TestDirectory, name), Path.Combine(folder, name))
+        Next
+        Dim log As String = Path.Combine(folder, "msiexec.log")
+        ' The way to the web host is down.
+        Dim proxy As String = "http://127.0.0.1:" & FreePort()
+        Using p As Process = StandIns.Start("mono", "pnupdate.exe", folder, "MSIEXEC_LOG", log, "TMPDIR", StandIns.NewFolder(), "MONO_IOMAP", "all", "http_proxy", proxy, "https_proxy", proxy)
+            ErrorReportFormTests.Press("pnupdate", "Return")
+            Assert.That(p.WaitForExit(60000), "pnupdate.exe exits once its message is answered")
+        End Using
+        Assert.That(DialogWatcher.WaitFor(Function() File.Exists(log), 5), [Is].False, "msiexec was started")
+    End Sub
 End Class
