@@ -85,7 +85,7 @@ Public Class ErrorReportForm
         Symbols = ReadINI(PSSymbols, "SyladsSymbols", "PATH", "")
 
         Dim mac As System.Net.NetworkInformation.NetworkInterface() = System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
-        Dim rk As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\LanleVel\Registration", True)
+        Dim rk As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\LanleVel\Registration")
 
         Dim ReportList As New ArrayList
 
@@ -126,6 +126,7 @@ Public Class ErrorReportForm
         ' for missing values.
         TextBox3.Text = rk.GetValue("First Name", "") & " " & rk.GetValue("Last Name", "")
         TextBox4.Text = rk.GetValue("Email", "")
+        rk.Close()
 
     End Sub
 
@@ -215,7 +216,8 @@ Public Class ErrorReportForm
 
     Public Function PHP(ByVal url As String, ByVal method As String, ByVal data As String)
         Dim server As WebRequest
-        Dim dataStream As Stream
+        Dim dataStream As Stream = Nothing
+        Dim webresp As WebResponse = Nothing
         Dim bytearray As Byte()
         Dim Webdata As String
         Try
@@ -228,7 +230,6 @@ Public Class ErrorReportForm
             dataStream = server.GetRequestStream()
             dataStream.Write(bytearray, 0, bytearray.Length)
             dataStream.Close()
-            Dim webresp As WebResponse
             webresp = server.GetResponse()
             dataStream = webresp.GetResponseStream()
             Dim reader As New StreamReader(dataStream)
@@ -246,6 +247,9 @@ Public Class ErrorReportForm
                 MsgBox(xError)
             End If
             Return "ERROR"
+        Finally
+            If dataStream IsNot Nothing Then dataStream.Close()
+            If webresp IsNot Nothing Then webresp.Close()
         End Try
     End Function
 

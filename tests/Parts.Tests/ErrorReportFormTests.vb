@@ -41,6 +41,20 @@ Public Class ErrorReportFormTests
     End Sub
 
     <Test>
+    Public Sub ShowForm_WithoutTheRegistrationKey_ReportsNULLAndLeavesTheFieldsBlank()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\LanleVel\Registration")
+        Try
+            Using form As New ErrorReportForm()
+                form.ShowForm("Main", "Program.vb", "42", "ProjectNotify")
+                Assert.That(Field(form, "TextBox1").Text, Does.Contain("First Name:NULL" & vbCrLf).And.Contain("Email:NULL" & vbCrLf))
+                Assert.That({Field(form, "TextBox3").Text, Field(form, "TextBox4").Text}, [Is].EqualTo({" ", ""}))
+            End Using
+        Finally
+            Call New StandIns().SetUp() ' the installer's values again
+        End Try
+    End Sub
+
+    <Test>
     Public Sub ShowDetails_TogglesTheHeight()
         Using form As New ErrorReportForm()
             form.ShowForm("Main", "Program.vb", "42", "ProjectNotify")
