@@ -41,10 +41,7 @@ case "$prog" in
     # The installer and the data installs write these INI files (%ProgramData%, /usr/share under Mono); samples stand in.
     [ -f /usr/share/LanleVel/PMVersions.ini ] || cp -r stubs/ProgramData/LanleVel /usr/share/ ;;
   webhost) exit 0 ;;
-  ErrorReportExample) exe=001_ErrorReporting/example/bin/Debug/ErrorReportExample.exe
-    # The installer writes the registration key that the report dialog reads; an empty one stands in for it.
-    reg=~/.mono/registry/CurrentUser/software/lanlevel/registration
-    [ -f $reg/values.xml ] || { mkdir -p $reg; echo '<values/>' >$reg/values.xml; } ;;
+  ErrorReportExample) exe=001_ErrorReporting/example/bin/Debug/ErrorReportExample.exe ;;
   *) echo "unknown program: $prog" >&2; exit 2 ;;
 esac
 [ -f "$exe" ] || ./build.sh
