@@ -120,6 +120,55 @@ Public Class InstallTests
         Assert.That(frm.lblProgress.Text, [Is].EqualTo("Done: 100%"))
     End Sub
 
+    ''' <summary>Serves the web host's www.lanlevel.example files at url; the first request gets 503 Service Unavailable.</summary>
+    Private Function ServeFailingOnce(url As String) As Net.HttpListener
+        Dim listener As New Net.HttpListener()
+        listener.Prefixes.Add(url)
+        listener.Start()
+        Dim first As Boolean = True
+        Dim answer As AsyncCallback = Nothing
+        answer = Sub(result)
+                     Try
+                         Dim ctx = listener.EndGetContext(result)
+                         listener.BeginGetContext(answer, Nothing)
+                         Dim data As String = Path.Combine(Machine.Root, "stubs", "WebHost", "www", "www.lanlevel.example", ctx.Request.Url.AbsolutePath.TrimStart("/"c))
+                         If first Then
+                             first = False
+                             ctx.Response.StatusCode = 503
+                         ElseIf File.Exists(data) Then
+                             Dim bytes() As Byte = File.ReadAllBytes(data)
+                             ctx.Response.ContentLength64 = bytes.Length
+                             ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
+                         Else
+                             ctx.Response.StatusCode = 404
+                         End If
+                         ctx.Response.Close()
+                     Catch
+                     End Try
+                 End Sub
+        listener.BeginGetContext(answer, Nothing)
+        Return listener
+    End Function
+
+    <Test>
+    Public Sub StandardMode_ADownloadWhoseLocationFailsOnceComesFromItsMirror()
+        Load()
+        Dim url As String = $"http://127.0.0.1:{FreePort()}/"
+        Dim listener As Net.HttpListener = ServeFailingOnce(url)
+        Try
+            clsVars.serverurl = url & "downloads" ' as if PNServer.php named this download server
+            Tick(frmMain.maintable, "ACME SEATING Catalogs")
+            Using w As New DialogWatcher()
+                Assert.That(Update(frm.DataTab), "reloaded")
+            End Using
+        Finally
+            listener.Close()
+        End Try
+
+        Assert.That(Files(settings.dllocation), [Is].EqualTo({"ACME_Catalogs.msi"}))
+        Assert.That(Installs(), [Is].EqualTo({String.Format("/i {0}\ACME_Catalogs.msi /q INSTALLDIR={1}", settings.dllocation, clsVars.pscat)}))
+    End Sub
+
     <Test>
     Public Sub SoftwareTab_TickedRowIsDownloadedAndInstalled()
         Load()

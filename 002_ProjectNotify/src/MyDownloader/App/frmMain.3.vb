@@ -121,7 +121,7 @@ Partial Public Class frmMain
                         ddlf = d(0)
                         downloadSrc = ResourceLocation.FromURL(ddlf)
                         downloadSrc.BindProtocolProviderType()
-                        Dim mirrors() As ResourceLocation = {ResourceLocation.FromURL(instlist(dd).ToString)}
+                        Dim mirrors() As ResourceLocation = {ResourceLocation.FromURL(ddlf)}
                         Dim filename As String = System.IO.Path.GetFileName(ddlf)
                         Dim target As String = String.Format("{0}\{1}", dlloc, filename)
 
