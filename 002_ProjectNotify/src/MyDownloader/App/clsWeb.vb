@@ -18,12 +18,14 @@ Public Class clsWeb
         Try
             Dim p As Net.Sockets.TcpClient
             p = New Net.Sockets.TcpClient
-            With p
-                .SendTimeout = 5000
-                .ReceiveTimeout = 5000
-                .Connect(url, "80")
-            End With
-            Return True
+            Using p
+                With p
+                    .SendTimeout = 5000
+                    .ReceiveTimeout = 5000
+                    .Connect(url, "80")
+                End With
+                Return True
+            End Using
         Catch
             Return False
         End Try
@@ -40,29 +42,31 @@ Public Class clsWeb
             Dim objResponse As System.Net.WebResponse
             objResponse = objRequest.GetResponse
 
-            Dim sr As System.IO.Stream
-            sr = objResponse.GetResponseStream
+            Using objResponse
+                Dim sr As System.IO.Stream
+                sr = objResponse.GetResponseStream
 
-            Dim objDoc As System.IO.StreamReader
-            objDoc = New System.IO.StreamReader(sr)
+                Dim objDoc As System.IO.StreamReader
+                objDoc = New System.IO.StreamReader(sr)
 
-            Dim contents As String
-            contents = objDoc.ReadToEnd
+                Dim contents As String
+                contents = objDoc.ReadToEnd
 
-            objResponse.Close()
-            sr.Close()
-            objDoc.Close()
+                objResponse.Close()
+                sr.Close()
+                objDoc.Close()
 
-            sr.Dispose()
-            objDoc.Dispose()
+                sr.Dispose()
+                objDoc.Dispose()
 
-            clsCommon.WriteLog("Done Getting PHP: " & url)
+                clsCommon.WriteLog("Done Getting PHP: " & url)
 
-            If contents = "" Then
-                Throw New Exception("No response from server.")
-            Else
-                Return contents
-            End If
+                If contents = "" Then
+                    Throw New Exception("No response from server.")
+                Else
+                    Return contents
+                End If
+            End Using
 
         Catch ex As Exception
             Dim logtext As String
@@ -87,7 +91,7 @@ Public Class clsWeb
             MsgBox("Date is missing from PMVersions.ini. Please reinstall ProjectNotify.")
             Environment.Exit(0)
         End If
-        If updatedate <> storedate Then
+        If updatedate <> "" And updatedate <> storedate Then
             clsFile.OpenFileSimple(pnpath, "")
             System.Threading.Thread.Sleep(5000)
         End If
@@ -104,14 +108,19 @@ Public Class clsWeb
 
         'Gets RSS feed from reader
         Dim feed = SyndicationFeed.Load(reader)
+        reader.Close()
 
         'Collects title and link of each feed item
         Dim rssarray As New ArrayList
 
         For Each itemm As SyndicationItem In feed.Items
-            rssarray.Add(itemm.Title.Text)
-            rssarray.Add(itemm.Links(0).Uri.ToString)
+            rssarray.Add(If(itemm.Title Is Nothing, "", itemm.Title.Text))
+            rssarray.Add(If(itemm.Links.Count = 0, "", itemm.Links(0).Uri.ToString))
         Next
+
+        If rssarray.Count = 0 Then
+            Exit Sub
+        End If
 
         Dim oldrss As String
         oldrss = rssarray(0)
@@ -130,7 +139,7 @@ Public Class clsWeb
 
             My.Settings.msgq = msgpopup.lblRSSTitle.Text
             My.Settings.Save()
-            msgpopup.Close()
+            msgpopup.Dispose()
         End If
     End Sub
 
@@ -146,6 +155,7 @@ Public Class clsWeb
                     If imglist.Images.ContainsKey(mfgcode) = False Then
                         bmp = Image.FromStream(New IO.MemoryStream(web.DownloadData(urlPS)))
                         imglist.Images.Add(mfgcode, ReplaceColor(bmp, Color.White, Color.Transparent, 20))
+                        bmp.Dispose()
                     End If
                 Catch
                     If imglist.Images.ContainsKey(mfgcode) = False Then
@@ -202,7 +212,9 @@ Public Class clsWeb
 
         Next ' jj (for each column...)
 
-        Return CType(ImgNew.Clone(), Image)
+        Dim result As Image = CType(ImgNew.Clone(), Image)
+        ImgNew.Dispose()
+        Return result
     End Function
 
 End Class
