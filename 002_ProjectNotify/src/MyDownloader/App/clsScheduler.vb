@@ -149,7 +149,8 @@ Public Class clsScheduler
                 Next
             End Using
             Refschedlist(datagrid)
-        Catch
+        Catch ex As Exception
+            MsgBox("Cannot remove task from task scheduler.")
         End Try
 
     End Sub

@@ -425,7 +425,7 @@ Partial Public Class frmMain
 
         Dim sandMEXCEL As New SaveFileDialog
         With sandMEXCEL
-            .InitialDirectory = CStr(16)
+            .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
             .Filter = "csv files (*.csv)|*.csv|All files (*.*)|*.*"
             .Title = "Save CSV File"
             .FileName = "Downloads.csv"

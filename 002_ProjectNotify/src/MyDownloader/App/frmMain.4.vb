@@ -531,7 +531,7 @@ Partial Public Class frmMain
         SetTitleBars()
         mnuStrip.Enabled = True
         btnUpdate.Enabled = True
-        If MFGGrid.RowCount = 0 Or SWGrid.RowCount = 0 Then btnUpdate.Enabled = False
+        If MFGGrid.RowCount = 0 And SWGrid.RowCount = 0 Then btnUpdate.Enabled = False
         Loading_Remove()
         Application.DoEvents()
         MFGGrid.Visible = True
