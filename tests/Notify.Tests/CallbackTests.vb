@@ -248,6 +248,9 @@ Public Class CallbackTests
         Assert.That(frm.fgStatus.Rows.Count - 1, [Is].EqualTo(2))
         Assert.That(frm.fgStatus.Cols("CAT_NAME")(2), [Is].EqualTo("Tables"))
         Assert.That({frm.fgStatus.Cols(1).Caption, frm.fgStatus.Cols("CAT_ID").Visible}, [Is].EqualTo({"Status", False}))
+        ' Clear Queue drops the pushed rows, which the window has not accepted yet.
+        frm.ClearAllToolStripMenuItem.PerformClick()
+        Assert.That(Queue(), [Is].Empty)
     End Sub
 
     <Test>
@@ -273,11 +276,20 @@ Public Class CallbackTests
 
     <Test>
     Public Sub Tiles_OnlyExpiredCatalogs_OfferTheLegacyCatalog_LegacyChecksQueueAndDrop()
-        Using w As New DialogWatcher(answers:={DialogResult.Yes})
-            PushData(ServiceData())
+        Using w As New DialogWatcher(answers:={DialogResult.OK, DialogResult.Yes})
+            ' Delta has its data installed and only a data update (CAT_ID 0) to get, and no catalog to offer.
+            Dim data = ServiceData()
+            Enterprises(4) = {"Delta", "DEL"}
+            AddEnt(data.Tables("ENT_REMOTE"), 4)
+            AddCat(data.Tables("DATA_LOCAL"), 4, 0, "Delta Data", "", "2024", "Installed")
+            AddCat(data.Tables("MAIN"), 4, 0, "Delta Data", "", "2025", "Update Required")
+            PushData(data)
+            TileOf(4).Checked = True
+            Assert.That({TileOf(4).Checked, Queue().Any()}, [Is].EqualTo({False, False}), "nothing to install: nothing queued")
             TileOf(3).Checked = True
-            Assert.That(w.Seen, Has.Count.EqualTo(1))
-            Assert.That(w.Seen(0), Does.Contain("Catalogs are EXPIRED for Zenith"))
+            Assert.That(w.Seen, Has.Count.EqualTo(2))
+            Assert.That(w.Seen(0), Does.Contain("No Catalogs/Data available to install for Delta"))
+            Assert.That(w.Seen(1), Does.Contain("Catalogs are EXPIRED for Zenith"))
         End Using
         Assert.That(Queue(), [Is].EqualTo({"31:Not Installed"}))
         Assert.That(Globals.ds.status.Rows(0)("DISABLE"), [Is].EqualTo("4"))
@@ -302,6 +314,7 @@ Public Class CallbackTests
             ' The service has Acme's new Desks queued.
             Dim data = ServiceData()
             data.Tables("STATUS").ImportRow(data.Tables("MAIN").Select("CAT_ID=12")(0))
+            AddCat(data.Tables("CAT_REMOTE"), 1, 10, "Chairs", "CHR", "2023", "Not Installed")
             PushData(data)
             Assert.That({TileOf(1).Checked, TileOf(1).Text3 = "1"}, [Is].EqualTo({True, True}))
             TileOf(2).Checked = True
@@ -314,6 +327,14 @@ Public Class CallbackTests
             Assert.That(Queue(), [Is].Empty)
             Assert.That(frm.fgStatus.Rows.Count, [Is].EqualTo(1))
             Assert.That(TileOf(2).Checked, [Is].False)
+            ' Grouped by installed, Acme's legacy Chairs 2023 (its tile sits in Installed) is removed too.
+            Perform(frm.ribGroupByInstalled, "PerformClick")
+            Dim acme2023 = frm.fgLegacy.Nodes.First().Nodes.First().Row.Index
+            Assert.That(frm.fgLegacy.StartEditing(acme2023, frm.fgLegacy.Cols("CAT_NAME").Index) AndAlso frm.fgLegacy.FinishEditing())
+            Assert.That(Queue(), [Is].EqualTo({"10:Not Installed"}))
+            frm.fgStatus.Select(1, 1)
+            frm.RemoveToolStripMenuItem.PerformClick()
+            Assert.That(Queue(), [Is].Empty)
             Assert.That(w.Seen, [Is].Empty)
         End Using
     End Sub
@@ -446,6 +467,16 @@ Public Class CallbackTests
             Assert.That(frm.fgRecentlyAdded.Cols(1)(2), [Is].EqualTo("Lamps"))
             Dim pane = frm.c1Ribbon1.ApplicationMenu.RightPaneItems
             Assert.That(DirectCast(pane(1), C1.Win.Ribbon.RibbonListItem).Items(0).Text, [Is].EqualTo("Acme"))
+            ' Another program keeps the file open (released after 30 s): the window waits a while, not until then.
+            IO.File.WriteAllText(file, "<Recent><Enterprise name=""Acme"" code=""ACM""><Catalog name=""Desks"" date=""2026-12-03""/></Enterprise></Recent>")
+            Using w As New DialogWatcher(), held As New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.Read),
+                  release As New Threading.Timer(Sub(x) held.Dispose(), Nothing, 30000, -1)
+                Dim watch = Stopwatch.StartNew()
+                cb.TotalComplete()
+                Assert.That(watch.Elapsed.TotalSeconds, [Is].LessThan(20))
+                Assert.That(w.Seen, [Is].Empty)
+            End Using
+            Assert.That(frm.fgRecentlyAdded.Rows.Count - 1, [Is].EqualTo(1))
         Finally
             IO.File.Delete(file)
         End Try
@@ -474,7 +505,10 @@ Public Class CallbackTests
     <Test>
     Public Sub Grouping_TilesByInstalledOrAlphabet_InstalledGridByVersionOrCatalog()
         Using w As New DialogWatcher()
-            PushData(ServiceData())
+            ' Acme's Chairs 2026 comes after Lamps: the rows are not in catalog order.
+            Dim data = ServiceData()
+            AddCat(data.Tables("CAT_LOCAL"), 1, 15, "Chairs", "CHR", "2026", "Installed")
+            PushData(data)
             Perform(frm.ribGroupByInstalled, "PerformClick")
             Assert.That(frm.tcBasic.Groups.Select(Function(g) g.Text & ":" & String.Join(",", g.Tiles.Select(Function(x) x.Name))), [Is].EqualTo({"Installed:1", "A:", "B:2", "Z:3"}))
             Assert.That(settings.group_installed)
@@ -488,7 +522,7 @@ Public Class CallbackTests
             Assert.That(settings.group_data_bycat)
             Assert.That(frm.C1DockingTab1.SelectedTab, [Is].SameAs(frm.tabAdvanced))
             Perform(frm.ribGroupByVer_Installed, "PerformClick")
-            Assert.That(levelOne(), [Is].EqualTo({"2024", "2025"}))
+            Assert.That(levelOne(), [Is].EqualTo({"2024", "2025", "2026"}))
             Assert.That(settings.group_data_bycat, [Is].False)
             Assert.That(w.Seen, [Is].Empty)
         End Using

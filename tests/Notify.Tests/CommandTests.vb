@@ -301,7 +301,7 @@ Public Class CommandTests
         frm.BindData(sent.GetXml, sent.GetXmlSchema)
     End Sub
 
-    <Test>
+    <Test, SetCulture("ko-KR")>
     Public Sub Settings_ShowsTheServiceValues_SendsTheEditedOnesAndKeepsThemeAndDebugLocally()
         Connect()
         Push()
@@ -349,6 +349,18 @@ Public Class CommandTests
         settings.isDarkTheme = False
         settings.isDebug = False
         settings.Save()
+        ' Opened again, the dialog reads back the schedule it sent, though this culture writes dates its own way.
+        service.Settings = service.Saved
+        Dim schedule As String = Nothing
+        Using w As New DialogWatcher(Function(f)
+                                         If TypeOf f IsNot frmSettings Then Return False
+                                         schedule = DirectCast(f, frmSettings).dtpSchedule2.Value.ToString("HH:mm")
+                                         f.Close()
+                                         Return True
+                                     End Function)
+            Click(frm.ribSettings)
+        End Using
+        Assert.That(schedule, [Is].EqualTo("02:30"))
     End Sub
 
     <Test>

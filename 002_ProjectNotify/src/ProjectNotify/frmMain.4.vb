@@ -274,12 +274,14 @@ Namespace ProjectNotify
                 End If
 
                 ' If every remaining row has CAT_ID 0, the enterprise is handled as expired or
-                ' legacy only. Those rows are still imported below.
+                ' legacy only. Those rows are still imported below, unless the check found nothing
+                ' to install and unchecked the tile.
                 w2 = r.CopyToDataTable()
                 r2 = w2.Select("CAT_ID<>0")
                 If r2.Count = 0 Then
                     'all catalogs are legacy or catalog has expired
                     CheckForLegacyCatalogs(entId.ToString, entName, e)
+                    If Not e.Tile.Checked Then Exit Sub
                 End If
             Else
                 ' With no rows, the loop below adds nothing and all tile counts become 0.

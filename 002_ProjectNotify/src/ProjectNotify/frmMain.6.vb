@@ -346,7 +346,7 @@ Partial Public Class frmMain
                 new_settings.Add("ProxyPassword", frm.ProxyPassword.Text)
                 new_settings.Add("MaxDownloads", "")
                 new_settings.Add("isScheduleEnabled", frm.chkEnableSched.Checked.ToString)
-                new_settings.Add("Schedule", nextSchedule.ToString)
+                new_settings.Add("Schedule", nextSchedule.ToString(CultureInfo.InvariantCulture))
                 new_settings.Add("EnterpriseExceptions", frm.ent_exceptions)
                 new_settings.Add("CatalogRetention", frm.C1NumericEdit1.Text)
                 new_settings.Add("CleanupSchedule", CleanupSchedule.ToString)

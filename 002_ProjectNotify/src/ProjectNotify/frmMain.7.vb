@@ -523,8 +523,12 @@ Partial Public Class frmMain
 
         If File.Exists(local_file) Then
 
+            ' The image is copied while its stream is open, so it can be drawn once the stream is
+            ' closed.
             Using objStream As New IO.FileStream(local_file, IO.FileMode.Open, IO.FileAccess.Read)
-                myImg = System.Drawing.Image.FromStream(objStream)
+                Using streamImg As System.Drawing.Image = System.Drawing.Image.FromStream(objStream)
+                    myImg = New System.Drawing.Bitmap(streamImg)
+                End Using
 
 
             End Using

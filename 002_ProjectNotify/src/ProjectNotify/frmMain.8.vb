@@ -45,8 +45,8 @@ Partial Public Class frmMain
             End If
 
             For Each ribButt As RibbonButton In btn
-                s = ribButt.Name + "32B"
-                b = ribButt.Name + "16B"
+                s = ribButt.Name + "32" + fixIn
+                b = ribButt.Name + "16" + fixIn
                 Dim small As Image = My.Resources.ResourceManager.GetObject(s)
                 Dim large As Image = My.Resources.ResourceManager.GetObject(b)
 
@@ -108,7 +108,7 @@ Partial Public Class frmMain
                 _color = Color.Black
             End If
             ' This must stay after the loop, which has already set these three buttons from their
-            ' B resources; this block overwrites them with white or black recolored icons.
+            ' fixIn resources; this block overwrites them with white or black recolored icons.
             ' Minimize and Expand build both sizes from the 16 pixel resource.
             DirectCast(MinimizeRibbonButton, RibbonIconItem).IconSet.Clear()
             DirectCast(MinimizeRibbonButton, RibbonIconItem).IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(32, 32), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.MinimizeRibbonButton16W, _color)))
@@ -523,8 +523,10 @@ Partial Public Class frmMain
         Dim _index As String = rowView.Row("ENT_NAME").ToString.Substring(0, 1)
 
         Dim _rows() As DataRow = ds.status.Select(String.Format("ENT_ID={0} AND CAT_ID={1}", _entid, _catid))
-        ' Only while grouping by installed do "Update Required" and "New" rows sit in "Installed".
-        If ribGroupByInstalled.Pressed And (_status = "Update Required" Or _status = "New") Then
+        ' Only while grouping by installed does the tile sit in "Installed": the tile of an
+        ' enterprise with something installed, whatever the row's status (a legacy row reads "Not
+        ' Installed").
+        If ribGroupByInstalled.Pressed AndAlso tcBasic.Groups("Installed").Tiles(_entid) IsNot Nothing Then
             _index = "Installed"
         Else
             Dim dummy As Integer = Nothing

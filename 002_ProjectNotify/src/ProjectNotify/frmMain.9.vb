@@ -52,7 +52,9 @@ Partial Public Class frmMain
         End With
 
         If ds.status.Rows.Count <> 0 Then
-            For Each r As System.Data.DataRow In ds.status.Rows
+            ' Select() takes a copy: deleting a row that was added and not yet accepted removes it
+            ' from Rows at once.
+            For Each r As System.Data.DataRow In ds.status.Select()
                 r.Delete()
             Next
         End If
@@ -214,8 +216,9 @@ Partial Public Class frmMain
                 .Tree.Column = .Cols("CAT_NAME").Index
                 .AllowMerging = AllowMergingEnum.Nodes
 
-                ' Subtotal only groups adjacent equal values, so the sort must come before it.
-                .Sort(SortFlags.Ascending, S, S)
+                ' Subtotal only groups adjacent equal values, so the sort must come before it: by
+                ' enterprise, then by catalog code within it.
+                DirectCast(.DataSource, DataTable).DefaultView.Sort = $"{.Cols(S).Name} ASC, CAT_CODE ASC"
                 ' Level 0 groups by enterprise and level 1 by catalog code; the "{0}" caption
                 ' shows the group value itself.
                 .Subtotal(AggregateEnum.None, 0, "ENT_ID", "ENT_ID", "ENT_ID", "{0}")
@@ -270,7 +273,7 @@ Partial Public Class frmMain
                 .Tree.Column = .Cols("CAT_NAME").Index
                 .AllowMerging = AllowMergingEnum.Nodes
 
-                .Sort(SortFlags.Ascending, S, S)
+                DirectCast(.DataSource, DataTable).DefaultView.Sort = $"{.Cols(S).Name} ASC, VER ASC"
                 .Subtotal(AggregateEnum.None, 0, "ENT_ID", "ENT_ID", "ENT_ID", "{0}")
                 ' Same layout as the catalog grouping, but level 1 groups by VER.
                 .Subtotal(AggregateEnum.None, 1, "VER", "VER", "VER", "{0}")
@@ -433,9 +436,12 @@ Partial Public Class frmMain
 
         Dim XmlDocument As New XmlDocument
 
-        ' Polls every 500 ms with no limit until the file can be opened exclusively.
-        While IsFileInUse(New FileInfo(filename))
+        ' Polls every 500 ms, at most 10 times, until the file can be opened exclusively; then the
+        ' load is tried anyway, so the UI thread never waits longer than 5 seconds.
+        Dim tries As Integer = 0
+        While IsFileInUse(New FileInfo(filename)) AndAlso tries < 10
             Thread.Sleep(500)
+            tries += 1
         End While
 
         Try
