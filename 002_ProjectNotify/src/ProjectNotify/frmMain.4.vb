@@ -314,7 +314,7 @@ Namespace ProjectNotify
             ' A legacy offer is made only when cat_remote has rows for this enterprise. Only the
             ' last row under the first matching fgLegacy node is edited, on column 4.
             If ds.cat_remote.Select(String.Format("ENT_ID={0}", entid)).Count <> 0 Then
-                If vbYes = MsgBox(String.Format("Catalogs are EXPIRED for {0}. Do you want install a legacy catalog?", entname), vbCritical + vbYesNo + vbQuestion) Then
+                If vbYes = MsgBox(String.Format("Catalogs are EXPIRED for {0}. Do you want install a legacy catalog?", entname), vbYesNo + vbQuestion) Then
                     'find the legacy catalog of an entid
                     'legacy only shoudl install the non legacy catalogs under them
                     For Each r As C1.Win.C1FlexGrid.Node In fgLegacy.Nodes

@@ -71,9 +71,9 @@ Partial Public Class frmMain
         AppendStatus("Scrolling to " & lbl1.Text, EventLogEntryType.Information)
         If C1DockingTab1.SelectedTab Is tabBasic Then
             For Each GR As C1.Win.C1Tile.Group In tcBasic.Groups
-                ' Every group whose text equals the letter is scrolled to, with no early exit, so
-                ' the last match ends up in view.
-                If GR.Text = lbl1.Text Then
+                ' Every group whose text equals the letter, in either case, is scrolled to, with no
+                ' early exit, so the last match ends up in view.
+                If String.Equals(GR.Text, lbl1.Text, StringComparison.OrdinalIgnoreCase) Then
                     tcBasic.ScrollToGroup(GR, True)
                 End If
             Next
@@ -84,10 +84,10 @@ Partial Public Class frmMain
                 ' Skips the first row, which is the fixed header row.
                 If i > 1 Then
                     ' Group header rows are skipped, because only data rows carry an enterprise
-                    ' name to match. The comparison is case-sensitive, and Substring throws if
-                    ' ENT_NAME is empty.
+                    ' name to match. The comparison ignores case, as LoadAlphabet does, and
+                    ' Substring throws if ENT_NAME is empty.
                     If Not r.IsNode Then
-                        If r("ENT_NAME").ToString.Substring(0, 1) = lbl1.Text Then
+                        If String.Equals(r("ENT_NAME").ToString.Substring(0, 1), lbl1.Text, StringComparison.OrdinalIgnoreCase) Then
                             ' Selects the group holding the first matching row, not the data row
                             ' itself.
                             r.Node.Parent.Select()
@@ -104,7 +104,7 @@ Partial Public Class frmMain
                 i += 1
                 If i > 1 Then
                     If Not r.IsNode Then
-                        If r("ENT_NAME").ToString.Substring(0, 1) = lbl1.Text Then
+                        If String.Equals(r("ENT_NAME").ToString.Substring(0, 1), lbl1.Text, StringComparison.OrdinalIgnoreCase) Then
                             r.Node.Parent.Select()
                             r.Node.Parent.EnsureVisible()
                             Exit For
@@ -206,9 +206,10 @@ Partial Public Class frmMain
                 fgAdvanced.AllowMerging = AllowMergingEnum.Nodes Or AllowMergingEnum.Spill
                 ' Sorting by ENT_NAME before Subtotal is required. Subtotal adds a header row each
                 ' time the grouping value changes between adjacent rows, so the rows of one
-                ' enterprise must be contiguous. It also puts enterprise groups in name order,
-                ' which ScrollAlph relies on when it stops at the first match.
-                .Sort(SortFlags.Ascending, i, i)
+                ' enterprise must be contiguous, and within it the rows of one version or catalog.
+                ' It also puts enterprise groups in name order, which ScrollAlph relies on when it
+                ' stops at the first match.
+                DirectCast(.DataSource, DataTable).DefaultView.Sort = $"{.Cols(i).Name} ASC, {If(My.Settings.group_data_bycat, "CAT_CODE", "VER")} ASC"
                 ' AggregateEnum.None computes nothing, so Subtotal only inserts level 0 headers
                 ' per ENT_ID, captioned with the group value through "{0}".
                 .Subtotal(AggregateEnum.None, 0, "ENT_ID", "ENT_ID", "ENT_ID", "{0}")
@@ -218,8 +219,8 @@ Partial Public Class frmMain
                     .Subtotal(AggregateEnum.None, 1, "CAT_CODE", "CAT_CODE", "CAT_CODE", "{0}")
                     ribGroupByCat_Installed.Pressed = True
                 Else
-                    ' Level 1 splits each enterprise by VER or CAT_CODE. Only adjacent rows with
-                    ' the same value share a header, since rows are sorted by ENT_NAME alone.
+                    ' Level 1 splits each enterprise by VER or CAT_CODE; the rows were sorted by it
+                    ' within each enterprise above.
                     .Subtotal(AggregateEnum.None, 1, "VER", "VER", "VER", "{0}")
                     ribGroupByVer_Installed.Pressed = True
                 End If

@@ -87,8 +87,11 @@ Partial Public Class frmMain
                         If mygrid.Rows(e.Row).Selected = False Then
                             Dim newstyle = mygrid.Styles.Add("TestStyle")
                             newstyle.ForeColor = Globals.myAccentColor
-                            Dim newfont = New Font(e.Style.Font, FontStyle.Bold)
-                            newstyle.Font = newfont
+                            ' The bold font is made once; the style keeps it for later paints.
+                            If Not newstyle.Font.Bold Then
+                                Dim newfont = New Font(e.Style.Font, FontStyle.Bold)
+                                newstyle.Font = newfont
+                            End If
                             e.Style = newstyle
                         End If
                     End If

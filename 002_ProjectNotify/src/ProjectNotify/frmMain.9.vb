@@ -323,14 +323,18 @@ Partial Public Class frmMain
     Private Sub Panel1_Paint(sender As Object, e As PaintEventArgs) Handles Panel1.Paint
         ' The form-sized rectangle is clipped to the panel, and the brush spans the panel's
         ' height.
-        e.Graphics.FillRectangle(Me.PaintBG(Panel1.Height), Me.ClientRectangle)
+        Using bg = Me.PaintBG(Panel1.Height)
+            e.Graphics.FillRectangle(bg, Me.ClientRectangle)
+        End Using
     End Sub
     Private Sub Panel2_Paint(sender As Object, e As PaintEventArgs) Handles Panel2.Paint
-        e.Graphics.FillRectangle(Me.PaintBG(Panel2.Height), Me.ClientRectangle)
+        Using bg = Me.PaintBG(Panel2.Height)
+            e.Graphics.FillRectangle(bg, Me.ClientRectangle)
+        End Using
     End Sub
     ''' <summary>
-    ''' Returns a new vertical gradient from the top to myheight each call; past myheight the
-    ''' gradient repeats.
+    ''' Returns a new vertical gradient from the top to myheight each call, which the caller
+    ''' disposes; past myheight the gradient repeats.
     ''' </summary>
     Public Shared Function PaintBG(myheight As Integer) As System.Drawing.Drawing2D.LinearGradientBrush
         Dim myBrush As System.Drawing.Drawing2D.LinearGradientBrush = Nothing
@@ -356,8 +360,7 @@ Partial Public Class frmMain
             ' With no file, the grid and the ribbon's Recently Added pane keep their previous
             ' contents.
             If Not File.Exists(recXML) Then Return
-            ' An unreadable file yields an empty document whose DocumentElement is Nothing; the
-            ' resulting exception reaches the Catch below.
+            ' An unreadable file throws from the load, and the exception reaches the Catch below.
             Dim doc As XmlNode = GetXmlDocumentFromFile(recXML).DocumentElement
             Dim nodeCount As Integer = doc.ChildNodes.Count
 
@@ -405,8 +408,9 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             logger.Error(ex.ToString, ex, True, "Error", Nothing)
-            ' Deleting the file means a malformed file fails only once instead of on every load.
-            If File.Exists(recXML) Then File.Delete(recXML)
+            ' Deleting the file means a malformed file fails only once instead of on every load. A
+            ' file that could not be read (in use, or gone) is left for the next load.
+            If File.Exists(recXML) AndAlso Not TypeOf ex Is IOException Then File.Delete(recXML)
         End Try
 
 
@@ -447,7 +451,8 @@ Partial Public Class frmMain
         Try
             XmlDocument.Load(filename)
         Catch ex As Exception
-
+            ' The caller reports the cause.
+            Throw
         End Try
 
         Return XmlDocument
