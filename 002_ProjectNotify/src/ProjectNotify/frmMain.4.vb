@@ -274,12 +274,14 @@ Namespace ProjectNotify
                 End If
 
                 ' If every remaining row has CAT_ID 0, the enterprise is handled as expired or
-                ' legacy only. Those rows are still imported below.
+                ' legacy only. Those rows are still imported below, unless the check found nothing
+                ' to install and unchecked the tile.
                 w2 = r.CopyToDataTable()
                 r2 = w2.Select("CAT_ID<>0")
                 If r2.Count = 0 Then
                     'all catalogs are legacy or catalog has expired
                     CheckForLegacyCatalogs(entId.ToString, entName, e)
+                    If Not e.Tile.Checked Then Exit Sub
                 End If
             Else
                 ' With no rows, the loop below adds nothing and all tile counts become 0.
@@ -312,7 +314,7 @@ Namespace ProjectNotify
             ' A legacy offer is made only when cat_remote has rows for this enterprise. Only the
             ' last row under the first matching fgLegacy node is edited, on column 4.
             If ds.cat_remote.Select(String.Format("ENT_ID={0}", entid)).Count <> 0 Then
-                If vbYes = MsgBox(String.Format("Catalogs are EXPIRED for {0}. Do you want install a legacy catalog?", entname), vbCritical + vbYesNo + vbQuestion) Then
+                If vbYes = MsgBox(String.Format("Catalogs are EXPIRED for {0}. Do you want install a legacy catalog?", entname), vbYesNo + vbQuestion) Then
                     'find the legacy catalog of an entid
                     'legacy only shoudl install the non legacy catalogs under them
                     For Each r As C1.Win.C1FlexGrid.Node In fgLegacy.Nodes

@@ -87,8 +87,11 @@ Partial Public Class frmMain
                         If mygrid.Rows(e.Row).Selected = False Then
                             Dim newstyle = mygrid.Styles.Add("TestStyle")
                             newstyle.ForeColor = Globals.myAccentColor
-                            Dim newfont = New Font(e.Style.Font, FontStyle.Bold)
-                            newstyle.Font = newfont
+                            ' The bold font is made once; the style keeps it for later paints.
+                            If Not newstyle.Font.Bold Then
+                                Dim newfont = New Font(e.Style.Font, FontStyle.Bold)
+                                newstyle.Font = newfont
+                            End If
                             e.Style = newstyle
                         End If
                     End If
@@ -346,7 +349,7 @@ Partial Public Class frmMain
                 new_settings.Add("ProxyPassword", frm.ProxyPassword.Text)
                 new_settings.Add("MaxDownloads", "")
                 new_settings.Add("isScheduleEnabled", frm.chkEnableSched.Checked.ToString)
-                new_settings.Add("Schedule", nextSchedule.ToString)
+                new_settings.Add("Schedule", nextSchedule.ToString(CultureInfo.InvariantCulture))
                 new_settings.Add("EnterpriseExceptions", frm.ent_exceptions)
                 new_settings.Add("CatalogRetention", frm.C1NumericEdit1.Text)
                 new_settings.Add("CleanupSchedule", CleanupSchedule.ToString)

@@ -52,7 +52,9 @@ Partial Public Class frmMain
         End With
 
         If ds.status.Rows.Count <> 0 Then
-            For Each r As System.Data.DataRow In ds.status.Rows
+            ' Select() takes a copy: deleting a row that was added and not yet accepted removes it
+            ' from Rows at once.
+            For Each r As System.Data.DataRow In ds.status.Select()
                 r.Delete()
             Next
         End If
@@ -214,8 +216,9 @@ Partial Public Class frmMain
                 .Tree.Column = .Cols("CAT_NAME").Index
                 .AllowMerging = AllowMergingEnum.Nodes
 
-                ' Subtotal only groups adjacent equal values, so the sort must come before it.
-                .Sort(SortFlags.Ascending, S, S)
+                ' Subtotal only groups adjacent equal values, so the sort must come before it: by
+                ' enterprise, then by catalog code within it.
+                DirectCast(.DataSource, DataTable).DefaultView.Sort = $"{.Cols(S).Name} ASC, CAT_CODE ASC"
                 ' Level 0 groups by enterprise and level 1 by catalog code; the "{0}" caption
                 ' shows the group value itself.
                 .Subtotal(AggregateEnum.None, 0, "ENT_ID", "ENT_ID", "ENT_ID", "{0}")
@@ -270,7 +273,7 @@ Partial Public Class frmMain
                 .Tree.Column = .Cols("CAT_NAME").Index
                 .AllowMerging = AllowMergingEnum.Nodes
 
-                .Sort(SortFlags.Ascending, S, S)
+                DirectCast(.DataSource, DataTable).DefaultView.Sort = $"{.Cols(S).Name} ASC, VER ASC"
                 .Subtotal(AggregateEnum.None, 0, "ENT_ID", "ENT_ID", "ENT_ID", "{0}")
                 ' Same layout as the catalog grouping, but level 1 groups by VER.
                 .Subtotal(AggregateEnum.None, 1, "VER", "VER", "VER", "{0}")
@@ -320,14 +323,18 @@ Partial Public Class frmMain
     Private Sub Panel1_Paint(sender As Object, e As PaintEventArgs) Handles Panel1.Paint
         ' The form-sized rectangle is clipped to the panel, and the brush spans the panel's
         ' height.
-        e.Graphics.FillRectangle(Me.PaintBG(Panel1.Height), Me.ClientRectangle)
+        Using bg = Me.PaintBG(Panel1.Height)
+            e.Graphics.FillRectangle(bg, Me.ClientRectangle)
+        End Using
     End Sub
     Private Sub Panel2_Paint(sender As Object, e As PaintEventArgs) Handles Panel2.Paint
-        e.Graphics.FillRectangle(Me.PaintBG(Panel2.Height), Me.ClientRectangle)
+        Using bg = Me.PaintBG(Panel2.Height)
+            e.Graphics.FillRectangle(bg, Me.ClientRectangle)
+        End Using
     End Sub
     ''' <summary>
-    ''' Returns a new vertical gradient from the top to myheight each call; past myheight the
-    ''' gradient repeats.
+    ''' Returns a new vertical gradient from the top to myheight each call, which the caller
+    ''' disposes; past myheight the gradient repeats.
     ''' </summary>
     Public Shared Function PaintBG(myheight As Integer) As System.Drawing.Drawing2D.LinearGradientBrush
         Dim myBrush As System.Drawing.Drawing2D.LinearGradientBrush = Nothing
@@ -353,8 +360,7 @@ Partial Public Class frmMain
             ' With no file, the grid and the ribbon's Recently Added pane keep their previous
             ' contents.
             If Not File.Exists(recXML) Then Return
-            ' An unreadable file yields an empty document whose DocumentElement is Nothing; the
-            ' resulting exception reaches the Catch below.
+            ' An unreadable file throws from the load, and the exception reaches the Catch below.
             Dim doc As XmlNode = GetXmlDocumentFromFile(recXML).DocumentElement
             Dim nodeCount As Integer = doc.ChildNodes.Count
 
@@ -402,8 +408,9 @@ Partial Public Class frmMain
 
         Catch ex As Exception
             logger.Error(ex.ToString, ex, True, "Error", Nothing)
-            ' Deleting the file means a malformed file fails only once instead of on every load.
-            If File.Exists(recXML) Then File.Delete(recXML)
+            ' Deleting the file means a malformed file fails only once instead of on every load. A
+            ' file that could not be read (in use, or gone) is left for the next load.
+            If File.Exists(recXML) AndAlso Not TypeOf ex Is IOException Then File.Delete(recXML)
         End Try
 
 
@@ -433,15 +440,19 @@ Partial Public Class frmMain
 
         Dim XmlDocument As New XmlDocument
 
-        ' Polls every 500 ms with no limit until the file can be opened exclusively.
-        While IsFileInUse(New FileInfo(filename))
+        ' Polls every 500 ms, at most 10 times, until the file can be opened exclusively; then the
+        ' load is tried anyway, so the UI thread never waits longer than 5 seconds.
+        Dim tries As Integer = 0
+        While IsFileInUse(New FileInfo(filename)) AndAlso tries < 10
             Thread.Sleep(500)
+            tries += 1
         End While
 
         Try
             XmlDocument.Load(filename)
         Catch ex As Exception
-
+            ' The caller reports the cause.
+            Throw
         End Try
 
         Return XmlDocument
