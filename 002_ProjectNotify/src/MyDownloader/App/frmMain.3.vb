@@ -221,6 +221,7 @@ Partial Public Class frmMain
             End If
         Catch ex As Exception
             clsCommon.WriteErrorLog("StartDLs", ex.ToString)
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, clsVars.appname)
         End Try
     End Sub
 
