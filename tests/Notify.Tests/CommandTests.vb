@@ -86,8 +86,8 @@ Public Class CommandTests
         Public Function RemoveCatalogsAsync(catalogs As String, force As Boolean) As Threading.Tasks.Task Implements IDataSync.RemoveCatalogsAsync
             Return Done("RemoveCatalogs")
         End Function
-        Public Function RemoveDataAsync(data As String) As Threading.Tasks.Task Implements IDataSync.RemoveDataAsync
-            Return Done("RemoveData")
+        Public Function RepairDataAsync(data As String) As Threading.Tasks.Task Implements IDataSync.RepairDataAsync
+            Return Done("RepairData")
         End Function
         Public Function SetCatalogStatusAsync(catalog_ids As String, status_number As Integer) As Threading.Tasks.Task Implements IDataSync.SetCatalogStatusAsync
             Return Done("SetCatalogStatus")

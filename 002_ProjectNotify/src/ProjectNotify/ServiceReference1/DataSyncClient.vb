@@ -45,8 +45,8 @@ Namespace ProjectNotify.ServiceReference1
             MyBase.Channel.RepairData(data)
         End Sub
 
-        Public Function RemoveDataAsync(ByVal data As String) As System.Threading.Tasks.Task Implements IDataSync.RemoveDataAsync
-            Return MyBase.Channel.RemoveDataAsync(data)
+        Public Function RepairDataAsync(ByVal data As String) As System.Threading.Tasks.Task Implements IDataSync.RepairDataAsync
+            Return MyBase.Channel.RepairDataAsync(data)
         End Function
 
         Public Sub SetCatalogStatus(ByVal catalog_ids As String, ByVal status_number As Integer) Implements IDataSync.SetCatalogStatus

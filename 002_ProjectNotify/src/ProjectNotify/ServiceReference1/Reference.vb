@@ -50,8 +50,8 @@ Namespace ProjectNotify.ServiceReference1
         <System.ServiceModel.OperationContractAttribute(IsOneWay:=true, Action:="http://tempuri.org/IDataSync/RepairData")>  _
         Sub [RepairData](ByVal data As String)
         
-        <System.ServiceModel.OperationContractAttribute(IsOneWay:=true, Action:="http://tempuri.org/IDataSync/RemoveData")>  _
-        Function [RemoveDataAsync](ByVal data As String) As System.Threading.Tasks.Task
+        <System.ServiceModel.OperationContractAttribute(IsOneWay:=true, Action:="http://tempuri.org/IDataSync/RepairData")>  _
+        Function [RepairDataAsync](ByVal data As String) As System.Threading.Tasks.Task
         
         <System.ServiceModel.OperationContractAttribute(IsOneWay:=true, Action:="http://tempuri.org/IDataSync/SetCatalogStatus")>  _
         Sub [SetCatalogStatus](ByVal catalog_ids As String, ByVal status_number As Integer)
