@@ -73,4 +73,30 @@ Public Class NotifyStartTests
         End Using
         Assert.That(frm.IsDisposed)
     End Sub
+
+    <Test>
+    Public Sub Start_ServiceStartedTwiceButNeverListening_TheLastAttemptSaysItCannotConnect()
+        settings.isLicenseAgreed = True
+        settings.svr_address = "127.0.0.1"
+        ' The service's starter where the program looks for it (Mono's Program Files folder is "").
+        Dim root As String = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles) & "/Configura Library Platform"
+        Dim made As Boolean = Not IO.Directory.Exists(root)
+        IO.Directory.CreateDirectory(root & "/Data Warehouse")
+        IO.File.WriteAllText(root & "/Data Warehouse/PMRunAs.exe", "#!/bin/sh" & vbLf)
+        Process.Start("chmod", $"+x ""{root}/Data Warehouse/PMRunAs.exe""").WaitForExit()
+        Dim frm As frmMain = Global.My.MyProject.Forms.frmMain
+        Try
+            Using deadline As New Timer With {.Interval = 60000}
+                AddHandler deadline.Tick, Sub() frm.Close()
+                deadline.Start()
+                Using w As New DialogWatcher(answers:={DialogResult.Yes, DialogResult.Yes, DialogResult.No})
+                    RunNotify()
+                    Assert.That(w.Seen, Has.Count.EqualTo(3))
+                    Assert.That(w.Seen(2), Does.Contain("Cannot connect to the CI Library Warehouse service. Do you want to contact support?"))
+                End Using
+            End Using
+        Finally
+            If made Then IO.Directory.Delete(root, True) Else IO.File.Delete(root & "/Data Warehouse/PMRunAs.exe")
+        End Try
+    End Sub
 End Class

@@ -209,6 +209,9 @@ Partial Public Class frmMain
                             CannotConnect(ex)
                             shouldRetry = False
                         End If
+                    ElseIf retryCount >= maxRetryAttempts Then
+                        CannotConnect(ex)
+                        shouldRetry = False
                     Else
                         ' Service might be starting up - wait before retrying
                         retryDelay = CInt(Math.Min(baseRetryDelayMs * Math.Pow(2, retryCount - 1), maxRetryDelayMs))
