@@ -212,6 +212,35 @@ Public Class CommandTests
     End Sub
 
     <Test>
+    Public Sub Server_SavingTheAddressOfARunningService_RetriesWithoutAskingToStartIt()
+        ' The start's early connection check (a second after Load) has passed.
+        DialogWatcher.WaitFor(Function() False, 2)
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "notify-service")
+        IO.Directory.CreateDirectory(dir)
+        IO.File.Copy("/bin/sleep", IO.Path.Combine(dir, "DataWarehouse"), True)
+        Dim running As Process = Process.Start(New ProcessStartInfo(IO.Path.Combine(dir, "DataWarehouse"), "300") With {.UseShellExecute = False})
+        Dim port As Integer = FreePort()
+        Dim listening As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, port)
+        listening.Start()
+        Try
+            Using w As New DialogWatcher(Function(f)
+                                             If TypeOf f IsNot frmServer Then Return False
+                                             Dim s = DirectCast(f, frmServer)
+                                             s.txtAddress.Text = "127.0.0.1"
+                                             s.txtSvrPort.Text = port.ToString
+                                             Return Closes(f, "btnSave")
+                                         End Function, {DialogResult.No, DialogResult.No})
+                Click(frm.ribServer)
+                Assert.That(DialogWatcher.WaitFor(Function() w.Said("contact support"), 40))
+                Assert.That(w.Seen, Has.Count.EqualTo(1))
+            End Using
+        Finally
+            running.Kill()
+            listening.Stop()
+        End Try
+    End Sub
+
+    <Test>
     Public Sub RefreshLogos_ExtractsTheServedLogosAndSavesTheirVersion()
         StartWebHost()
         Dim logos As String = Globals.images_path

@@ -86,7 +86,7 @@ Partial Public Class frmMain
     Private Function isDataWarehouseRunning() As Boolean
         Try
             ' Check for common service process names
-            For Each processname As String In {"ProjectMatrixDataSyncService.exe", "DataWarehouse.exe"}
+            For Each processname As String In {"ProjectMatrixDataSyncService", "DataWarehouse"}
                 If Process.GetProcessesByName(processname).Length > 0 Then
                     ' Process is running, now check if service is actually listening
                     If IsServiceListening() Then
