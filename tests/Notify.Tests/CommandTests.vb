@@ -427,6 +427,21 @@ Public Class CommandTests
         Assert.That(frm.btnStart2.Text & frm.c1Ribbon1.Enabled.ToString & frm.SmoothProgressBar1.Visible.ToString, [Is].EqualTo(" StartTrueFalse"))
     End Sub
 
+    <Test>
+    Public Sub UpdateQueue_StartWithTheServiceGone_ReportsItAndUnlocks()
+        Connect()
+        Push("347;40;Tables;Birch;;New")
+        Globals.isLoggedIn = True
+        host.Abort()
+        ' Mono's channel does not see the service go; it is dropped as a failed channel is.
+        CType(GetType(frmMain).GetProperty("client", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), DataSyncClient).Abort()
+        Using w As New DialogWatcher(answers:={DialogResult.Yes, DialogResult.No})
+            frm.btnStart2.PerformClick()
+            Assert.That(w.Seen.Last(), Does.StartWith("Error: Error contacting service to start the download: "))
+        End Using
+        Assert.That(frm.btnStart2.Text & frm.c1Ribbon1.Enabled.ToString & frm.SmoothProgressBar1.Visible.ToString, [Is].EqualTo(" Update NowTrueFalse"))
+    End Sub
+
     ''' <summary>Puts a recording stand-in for mmc first on PATH; returns the file it writes its command lines to.</summary>
     Private Shared Function RecordMmc() As String
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "notify-mmc")

@@ -625,13 +625,20 @@ Partial Public Class frmMain
         fgStatus.Select(-1, -1)
 
         'Start the download
-        CheckFault()
-        Dim ds As New DataSet
-        ' The table is copied because a DataTable can belong to only one DataSet, and adding
-        ' Globals.ds.status itself would throw. The service receives the copy's XML and its schema
-        ' together.
-        ds.Tables.Add(Globals.ds.status.Copy)
-        client.Download(ds.GetXml, ds.GetXmlSchema)
+        Try
+            CheckFault()
+            Dim ds As New DataSet
+            ' The table is copied because a DataTable can belong to only one DataSet, and adding
+            ' Globals.ds.status itself would throw. The service receives the copy's XML and its schema
+            ' together.
+            ds.Tables.Add(Globals.ds.status.Copy)
+            client.Download(ds.GetXml, ds.GetXmlSchema)
+        Catch ex As Exception
+            ' Service not reachable - report it and clear the download UI so the window is not left locked
+            AppendStatus($"Error contacting service to start the download: {ex.Message}", EventLogEntryType.Information)
+            logger.Error($"Error contacting service to start the download: {ex.Message}", ex, True, "Error", Nothing)
+            ClearDownloadUI()
+        End Try
     End Sub
 
     Public Sub CancelDownload()
