@@ -312,14 +312,16 @@ Module Globals
                             .Show()
                         End With
 
-                        Await manager.DownloadReleases(orderedreleases, Function(progress) updateform.StepProgress(progress, "Downloading"))
+                        Try
+                            Await manager.DownloadReleases(orderedreleases, Function(progress) updateform.StepProgress(progress, "Downloading"))
 
-                        Await manager.ApplyReleases(ui,
-                        Function(progress) updateform.StepProgress(progress, "Applying"))
+                            Await manager.ApplyReleases(ui,
+                            Function(progress) updateform.StepProgress(progress, "Applying"))
 
-                        Await manager.UpdateApp(Function(progress) updateform.StepProgress(progress, "Updating"))
-
-                        updateform.Close()
+                            Await manager.UpdateApp(Function(progress) updateform.StepProgress(progress, "Updating"))
+                        Finally
+                            updateform.Close()
+                        End Try
 
                         ' Settings are backed up before the restart so the new version can restore
                         ' them. Shortcuts are rebuilt to point at the new version folder.

@@ -83,6 +83,7 @@ Partial Public Class frmMain
 
                 Dim address As New EndpointAddress($"http://{My.Settings.svr_address}:{My.Settings.svr_port}/clp/server")
 
+                If client IsNot Nothing Then client.Abort()
                 instanceContext = New InstanceContext(New CallbackHandler())
                 client = New DataSyncClient(instanceContext, binding, address)
                 client.Open()

@@ -21,12 +21,13 @@ Public Class frmServer
         If Not Integer.TryParse(txtClientPort.Text.Trim(), clientPort) Then
             Return
         End If
-        Dim myProcess As New Process()
-        myProcess.StartInfo.FileName = "PortConfig.exe"
-        myProcess.StartInfo.Arguments = clientPort.ToString()
-        myProcess.Start()
-        ' Blocks the UI thread until the tool exits.
-        myProcess.WaitForExit()
+        Using myProcess As New Process()
+            myProcess.StartInfo.FileName = "PortConfig.exe"
+            myProcess.StartInfo.Arguments = clientPort.ToString()
+            myProcess.Start()
+            ' Blocks the UI thread until the tool exits.
+            myProcess.WaitForExit()
+        End Using
     End Sub
 
     Private Sub frmServer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -36,7 +37,9 @@ Public Class frmServer
 
     Private Sub SplitContainer2_Panel1_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles SplitContainer2.Panel1.Paint
         ' The fill is clipped to the panel, and the gradient spans its height.
-        e.Graphics.FillRectangle(PaintBG(SplitContainer2.Panel1.Height), Me.ClientRectangle)
+        Using brush = PaintBG(SplitContainer2.Panel1.Height)
+            e.Graphics.FillRectangle(brush, Me.ClientRectangle)
+        End Using
     End Sub
 
     Public Shared Function PaintBG(myheight As Integer) As System.Drawing.Drawing2D.LinearGradientBrush

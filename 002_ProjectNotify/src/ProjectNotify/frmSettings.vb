@@ -16,7 +16,9 @@ Public Class frmSettings
 
         ' The brush spans only the header height, so the gradient runs top to bottom across
         ' Panel1.
-        e.Graphics.FillRectangle(PaintBG(SplitContainer1.Panel1.Height), MyBase.ClientRectangle)
+        Using brush = PaintBG(SplitContainer1.Panel1.Height)
+            e.Graphics.FillRectangle(brush, MyBase.ClientRectangle)
+        End Using
     End Sub
 
     Public Shared Function PaintBG(myheight As Integer) As LinearGradientBrush
@@ -64,21 +66,22 @@ Public Class frmSettings
     End Sub
 
     Private Sub btnExceptions_Click(sender As Object, e As EventArgs) Handles btnExceptions.Click
-        Dim frmExceptions As New frmEnterpriseExceptions
-        ' The current list is handed in and replaced only on OK, so Cancel keeps the previous
-        ' exceptions.
-        frmExceptions.ent_exceptions = ent_exceptions
-        If frmExceptions.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            Dim ent As String = ""
+        Using frmExceptions As New frmEnterpriseExceptions
+            ' The current list is handed in and replaced only on OK, so Cancel keeps the previous
+            ' exceptions.
+            frmExceptions.ent_exceptions = ent_exceptions
+            If frmExceptions.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                Dim ent As String = ""
 
-            For Each dr As DataRow In frmExceptions.ent_except.Rows
-                ent += dr("ID").ToString() & "|"
-            Next
+                For Each dr As DataRow In frmExceptions.ent_except.Rows
+                    ent += dr("ID").ToString() & "|"
+                Next
 
-            ' Only the trailing separator is dropped, so IDs 12 and 40 become "12|40". No rows
-            ' gives an empty string.
-            ent_exceptions = ent.TrimEnd("|")
-        End If
+                ' Only the trailing separator is dropped, so IDs 12 and 40 become "12|40". No rows
+                ' gives an empty string.
+                ent_exceptions = ent.TrimEnd("|")
+            End If
+        End Using
     End Sub
 
     Private Sub frmSettings_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
