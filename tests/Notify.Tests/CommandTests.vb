@@ -86,8 +86,8 @@ Public Class CommandTests
         Public Function RemoveCatalogsAsync(catalogs As String, force As Boolean) As Threading.Tasks.Task Implements IDataSync.RemoveCatalogsAsync
             Return Done("RemoveCatalogs")
         End Function
-        Public Function RemoveDataAsync(data As String) As Threading.Tasks.Task Implements IDataSync.RemoveDataAsync
-            Return Done("RemoveData")
+        Public Function RepairDataAsync(data As String) As Threading.Tasks.Task Implements IDataSync.RepairDataAsync
+            Return Done("RepairData")
         End Function
         Public Function SetCatalogStatusAsync(catalog_ids As String, status_number As Integer) As Threading.Tasks.Task Implements IDataSync.SetCatalogStatusAsync
             Return Done("SetCatalogStatus")
@@ -209,6 +209,35 @@ Public Class CommandTests
         End Using
         Assert.That(boxes, [Is].EqualTo("127.0.0.1 8730 8731"))
         Assert.That($"{settings.svr_address} {settings.svr_port} {settings.client_port}", [Is].EqualTo("127.0.0.1 8730 8731"))
+    End Sub
+
+    <Test>
+    Public Sub Server_SavingTheAddressOfARunningService_RetriesWithoutAskingToStartIt()
+        ' The start's early connection check (a second after Load) has passed.
+        DialogWatcher.WaitFor(Function() False, 2)
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "notify-service")
+        IO.Directory.CreateDirectory(dir)
+        IO.File.Copy("/bin/sleep", IO.Path.Combine(dir, "DataWarehouse"), True)
+        Dim running As Process = Process.Start(New ProcessStartInfo(IO.Path.Combine(dir, "DataWarehouse"), "300") With {.UseShellExecute = False})
+        Dim port As Integer = FreePort()
+        Dim listening As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, port)
+        listening.Start()
+        Try
+            Using w As New DialogWatcher(Function(f)
+                                             If TypeOf f IsNot frmServer Then Return False
+                                             Dim s = DirectCast(f, frmServer)
+                                             s.txtAddress.Text = "127.0.0.1"
+                                             s.txtSvrPort.Text = port.ToString
+                                             Return Closes(f, "btnSave")
+                                         End Function, {DialogResult.No, DialogResult.No})
+                Click(frm.ribServer)
+                Assert.That(DialogWatcher.WaitFor(Function() w.Said("contact support"), 40))
+                Assert.That(w.Seen, Has.Count.EqualTo(1))
+            End Using
+        Finally
+            running.Kill()
+            listening.Stop()
+        End Try
     End Sub
 
     <Test>
@@ -408,6 +437,21 @@ Public Class CommandTests
         End Using
         Assert.That(Requests(2)(1), [Is].EqualTo("CancelDownload"))
         Assert.That(frm.btnStart2.Text & frm.c1Ribbon1.Enabled.ToString & frm.SmoothProgressBar1.Visible.ToString, [Is].EqualTo(" StartTrueFalse"))
+    End Sub
+
+    <Test>
+    Public Sub UpdateQueue_StartWithTheServiceGone_ReportsItAndUnlocks()
+        Connect()
+        Push("347;40;Tables;Birch;;New")
+        Globals.isLoggedIn = True
+        host.Abort()
+        ' Mono's channel does not see the service go; it is dropped as a failed channel is.
+        CType(GetType(frmMain).GetProperty("client", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), DataSyncClient).Abort()
+        Using w As New DialogWatcher(answers:={DialogResult.Yes, DialogResult.No})
+            frm.btnStart2.PerformClick()
+            Assert.That(w.Seen.Last(), Does.StartWith("Error: Error contacting service to start the download: "))
+        End Using
+        Assert.That(frm.btnStart2.Text & frm.c1Ribbon1.Enabled.ToString & frm.SmoothProgressBar1.Visible.ToString, [Is].EqualTo(" Update NowTrueFalse"))
     End Sub
 
     ''' <summary>Puts a recording stand-in for mmc first on PATH; returns the file it writes its command lines to.</summary>

@@ -83,6 +83,7 @@ Partial Public Class frmMain
 
                 Dim address As New EndpointAddress($"http://{My.Settings.svr_address}:{My.Settings.svr_port}/clp/server")
 
+                If client IsNot Nothing Then client.Abort()
                 instanceContext = New InstanceContext(New CallbackHandler())
                 client = New DataSyncClient(instanceContext, binding, address)
                 client.Open()
@@ -209,6 +210,9 @@ Partial Public Class frmMain
                             CannotConnect(ex)
                             shouldRetry = False
                         End If
+                    ElseIf retryCount >= maxRetryAttempts Then
+                        CannotConnect(ex)
+                        shouldRetry = False
                     Else
                         ' Service might be starting up - wait before retrying
                         retryDelay = CInt(Math.Min(baseRetryDelayMs * Math.Pow(2, retryCount - 1), maxRetryDelayMs))
