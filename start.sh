@@ -8,7 +8,7 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 prog=${1:?program name}; shift
 # Web host stand-in (stubs/WebHost): the code's host names point at 127.0.0.1, Mono trusts its self-signed
-# certificate (one per machine), and it serves stubs/WebHost/www on ports 80 and 443 in the background.
+# certificate (one per machine, in its machine store), and it serves stubs/WebHost/www on ports 80 and 443 in the background.
 web=stubs/WebHost cert=${XDG_CONFIG_HOME:-$HOME/.config}/webhost-stand-in
 hosts="www.lanlevel.example www.lanlevel.com www.updates.example downloads.example"
 for h in $hosts; do
@@ -25,7 +25,7 @@ if [[ $san != *DNS:downloads.example* ]]; then
     -inkey $cert/webhost.key -in $cert/webhost.crt -out $cert/webhost.pfx
   pkill -f "mono $web/bin/Debug/WebHost.exe" && sleep 1 || true
 fi
-cert-sync --quiet --user $cert/webhost.crt
+cert-sync --quiet $cert/webhost.crt
 exec 9>$web/webhost.lock; flock 9   # one start at a time
 if ! (exec 3<>/dev/tcp/127.0.0.1/443) 2>/dev/null; then
   [ -f $web/bin/Debug/WebHost.exe ] || ./build.sh
