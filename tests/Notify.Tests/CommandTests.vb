@@ -415,6 +415,22 @@ Public Class CommandTests
     End Sub
 
     <Test>
+    Public Sub InstalledCatalogs_RemoveWithTheServiceGone_ReportsItAndUnlocks()
+        Connect()
+        Push()
+        Globals.isLoggedIn = True
+        frm.fgAdvanced.Rows.Cast(Of C1.Win.C1FlexGrid.Row)().First(Function(r) r.IsNode AndAlso r.Node.Level = 1).Node.Checked = C1.Win.C1FlexGrid.CheckEnum.Checked
+        host.Abort()
+        CType(GetType(frmMain).GetProperty("client", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm), DataSyncClient).Abort()
+        Using w As New DialogWatcher(answers:={DialogResult.Yes, DialogResult.No})
+            frm.C1DockingTab1.SelectedTab = frm.tabAdvanced
+            frm.btnRemove.PerformClick()
+            Assert.That(w.Seen.Last(), Does.StartWith("Error: Error contacting service to delete catalogues: "))
+        End Using
+        Assert.That(frm.c1Ribbon1.Enabled)
+    End Sub
+
+    <Test>
     Public Sub UpdateQueue_StartSendsTheQueueWithItsSchema_CancelStopsAndClearsTheProgress()
         Connect()
         Push("347;40;Tables;Birch;;New")

@@ -195,16 +195,28 @@ Partial Public Class frmMain
                 Dim ask As Integer = MsgBox("Are you sure you want to force delete these catalogues? This may use a significant amount of system resources.", MessageBoxButtons.YesNo + MessageBoxIcon.Question)
                 If ask = DialogResult.Yes Then
                     LockGUI(False, "Deleting Catalogs")
-                    CheckFault()
-                    client.RemoveCatalogs(_toDelete.TrimEnd("|".ToChar), True)
+                    Try
+                        CheckFault()
+                        client.RemoveCatalogs(_toDelete.TrimEnd("|".ToChar), True)
+                    Catch ex As Exception
+                        ' Service not reachable - report it and unlock the window again
+                        logger.Error($"Error contacting service to delete catalogues: {ex.Message}", ex, True, "Error", Nothing)
+                        UnlockGUI()
+                    End Try
                 End If
             Else
                 Dim _msg As String = String.Format("Are you sure you want to delete the selected catalogues?{0}{0}Please make sure to close all running Configura apps including AutoCAD before continuing.", vbNewLine)
                 Dim ask As Integer = MsgBox(_msg, MessageBoxButtons.YesNo + MessageBoxIcon.Question)
                 If ask = DialogResult.Yes Then
                     LockGUI(False, "Deleting Catalogs")
-                    CheckFault()
-                    client.RemoveCatalogs(_toDelete.TrimEnd("|".ToChar), False)
+                    Try
+                        CheckFault()
+                        client.RemoveCatalogs(_toDelete.TrimEnd("|".ToChar), False)
+                    Catch ex As Exception
+                        ' Service not reachable - report it and unlock the window again
+                        logger.Error($"Error contacting service to delete catalogues: {ex.Message}", ex, True, "Error", Nothing)
+                        UnlockGUI()
+                    End Try
                 End If
             End If
 
@@ -238,8 +250,14 @@ Partial Public Class frmMain
             ' RemoveCatalogs.
             If ask = vbYes Then
                 LockGUI(False, String.Format("Deleting {0}", entname))
-                CheckFault()
-                client.RemoveCatalogs(_toDelete.TrimEnd("|".ToChar), False)
+                Try
+                    CheckFault()
+                    client.RemoveCatalogs(_toDelete.TrimEnd("|".ToChar), False)
+                Catch ex As Exception
+                    ' Service not reachable - report it and unlock the window again
+                    logger.Error($"Error contacting service to delete catalogues: {ex.Message}", ex, True, "Error", Nothing)
+                    UnlockGUI()
+                End Try
             End If
         Else
             MsgBox("No catalogues were selected to delete.", MessageBoxButtons.OK + MessageBoxIcon.Information)
