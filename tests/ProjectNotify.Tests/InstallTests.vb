@@ -120,50 +120,39 @@ Public Class InstallTests
         Assert.That(frm.lblProgress.Text, [Is].EqualTo("Done: 100%"))
     End Sub
 
-    ''' <summary>Serves the web host's www.lanlevel.example files at url; the first request gets 503 Service Unavailable.</summary>
-    Private Function ServeFailingOnce(url As String) As Net.HttpListener
-        Dim listener As New Net.HttpListener()
-        listener.Prefixes.Add(url)
+    ''' <summary>Answers two requests on port from the web host's www.lanlevel.example files; the first gets 503 Service Unavailable.</summary>
+    Private Sub ServeFailingOnce(port As Integer)
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, port)
         listener.Start()
-        Dim first As Boolean = True
-        Dim answer As AsyncCallback = Nothing
-        answer = Sub(result)
-                     Try
-                         Dim ctx = listener.EndGetContext(result)
-                         listener.BeginGetContext(answer, Nothing)
-                         Dim data As String = Path.Combine(Machine.Root, "stubs", "WebHost", "www", "www.lanlevel.example", ctx.Request.Url.AbsolutePath.TrimStart("/"c))
-                         If first Then
-                             first = False
-                             ctx.Response.StatusCode = 503
-                         ElseIf File.Exists(data) Then
-                             Dim bytes() As Byte = File.ReadAllBytes(data)
-                             ctx.Response.ContentLength64 = bytes.Length
-                             ctx.Response.OutputStream.Write(bytes, 0, bytes.Length)
-                         Else
-                             ctx.Response.StatusCode = 404
-                         End If
-                         ctx.Response.Close()
-                     Catch
-                     End Try
-                 End Sub
-        listener.BeginGetContext(answer, Nothing)
-        Return listener
-    End Function
+        Dim server As New Threading.Thread(
+            Sub()
+                For i As Integer = 1 To 2
+                    Using client = listener.AcceptTcpClient(), stream = client.GetStream(), reader As New StreamReader(stream)
+                        Dim data As String = Path.Combine(Machine.Root, "stubs", "WebHost", "www", "www.lanlevel.example", reader.ReadLine().Split(" "c)(1).TrimStart("/"c))
+                        Do Until reader.ReadLine() = ""
+                        Loop
+                        Dim found As Boolean = i > 1 AndAlso File.Exists(data)
+                        Dim body() As Byte = If(found, File.ReadAllBytes(data), {})
+                        Dim head() As Byte = Text.Encoding.ASCII.GetBytes($"HTTP/1.1 {If(found, "200 OK", "503 Service Unavailable")}{vbCrLf}Content-Length: {body.Length}{vbCrLf}Connection: close{vbCrLf}{vbCrLf}")
+                        stream.Write(head, 0, head.Length)
+                        stream.Write(body, 0, body.Length)
+                    End Using
+                Next
+                listener.Stop()
+            End Sub) With {.IsBackground = True}
+        server.Start()
+    End Sub
 
     <Test>
     Public Sub StandardMode_ADownloadWhoseLocationFailsOnceComesFromItsMirror()
         Load()
-        Dim url As String = $"http://127.0.0.1:{FreePort()}/"
-        Dim listener As Net.HttpListener = ServeFailingOnce(url)
-        Try
-            clsVars.serverurl = url & "downloads" ' as if PNServer.php named this download server
-            Tick(frmMain.maintable, "ACME SEATING Catalogs")
-            Using w As New DialogWatcher()
-                Assert.That(Update(frm.DataTab), "reloaded")
-            End Using
-        Finally
-            listener.Close()
-        End Try
+        Dim port As Integer = FreePort()
+        ServeFailingOnce(port)
+        clsVars.serverurl = $"http://127.0.0.1:{port}/downloads" ' as if PNServer.php named this download server
+        Tick(frmMain.maintable, "ACME SEATING Catalogs")
+        Using w As New DialogWatcher()
+            Assert.That(Update(frm.DataTab), "reloaded")
+        End Using
 
         Assert.That(Files(settings.dllocation), [Is].EqualTo({"ACME_Catalogs.msi"}))
         Assert.That(Installs(), [Is].EqualTo({String.Format("/i {0}\ACME_Catalogs.msi /q INSTALLDIR={1}", settings.dllocation, clsVars.pscat)}))
