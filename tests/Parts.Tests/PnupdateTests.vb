@@ -45,14 +45,10 @@ Public Class PnupdateTests
 
     <Test>
     Public Sub Pnupdate_WhenTheDownloadFailsSaysSoAndStartsNoMsiexec()
-        Dim folder As String = StandIns.NewFolder()
-        For Each name In {"pnupdate.exe", "msiexec.exe"}
-            File.Copy(Path.Combine(TestContext.CurrentContext.TestDirectory, name), Path.Combine(folder, name))
-        Next
-        Dim log As String = Path.Combine(folder, "msiexec.log")
+        Dim log As String = Path.Combine(StandIns.NewFolder(), "msiexec.log")
         ' The way to the web host is down.
         Dim proxy As String = "http://127.0.0.1:" & FreePort()
-        Using p As Process = StandIns.Start("mono", "pnupdate.exe", folder, "MSIEXEC_LOG", log, "TMPDIR", StandIns.NewFolder(), "MONO_IOMAP", "all", "http_proxy", proxy, "https_proxy", proxy)
+        Using p As Process = StandIns.Start("mono", "pnupdate.exe", TestContext.CurrentContext.TestDirectory, "MSIEXEC_LOG", log, "TMPDIR", StandIns.NewFolder(), "MONO_IOMAP", "all", "http_proxy", proxy, "https_proxy", proxy)
             ErrorReportFormTests.Press("pnupdate", "Return")
             Assert.That(p.WaitForExit(60000), "pnupdate.exe exits once its message is answered")
         End Using

@@ -195,28 +195,14 @@ Partial Public Class frmMain
                 Dim ask As Integer = MsgBox("Are you sure you want to force delete these catalogues? This may use a significant amount of system resources.", MessageBoxButtons.YesNo + MessageBoxIcon.Question)
                 If ask = DialogResult.Yes Then
                     LockGUI(False, "Deleting Catalogs")
-                    Try
-                        CheckFault()
-                        client.RemoveCatalogs(_toDelete.TrimEnd("|".ToChar), True)
-                    Catch ex As Exception
-                        ' Service not reachable - report it and unlock the window again
-                        logger.Error($"Error contacting service to delete catalogues: {ex.Message}", ex, True, "Error", Nothing)
-                        UnlockGUI()
-                    End Try
+                    SendRemoveCatalogs(_toDelete.TrimEnd("|".ToChar), True)
                 End If
             Else
                 Dim _msg As String = String.Format("Are you sure you want to delete the selected catalogues?{0}{0}Please make sure to close all running Configura apps including AutoCAD before continuing.", vbNewLine)
                 Dim ask As Integer = MsgBox(_msg, MessageBoxButtons.YesNo + MessageBoxIcon.Question)
                 If ask = DialogResult.Yes Then
                     LockGUI(False, "Deleting Catalogs")
-                    Try
-                        CheckFault()
-                        client.RemoveCatalogs(_toDelete.TrimEnd("|".ToChar), False)
-                    Catch ex As Exception
-                        ' Service not reachable - report it and unlock the window again
-                        logger.Error($"Error contacting service to delete catalogues: {ex.Message}", ex, True, "Error", Nothing)
-                        UnlockGUI()
-                    End Try
+                    SendRemoveCatalogs(_toDelete.TrimEnd("|".ToChar), False)
                 End If
             End If
 
@@ -224,6 +210,19 @@ Partial Public Class frmMain
             MsgBox("No catalogues were selected to delete.", MessageBoxButtons.OK + MessageBoxIcon.Information)
         End If
 
+    End Sub
+    ''' <summary>
+    ''' Sends the removal to the service once the window is locked; if the service cannot be
+    ''' reached, the failure is reported and the window unlocked again.
+    ''' </summary>
+    Private Sub SendRemoveCatalogs(catalogs As String, force As Boolean)
+        Try
+            CheckFault()
+            client.RemoveCatalogs(catalogs, force)
+        Catch ex As Exception
+            logger.Error($"Error contacting service to delete catalogues: {ex.Message}", ex, True, "Error", Nothing)
+            UnlockGUI()
+        End Try
     End Sub
     Private Sub RemoveEnterprise(ByVal entid As String, ByVal entname As String)
 
@@ -250,14 +249,7 @@ Partial Public Class frmMain
             ' RemoveCatalogs.
             If ask = vbYes Then
                 LockGUI(False, String.Format("Deleting {0}", entname))
-                Try
-                    CheckFault()
-                    client.RemoveCatalogs(_toDelete.TrimEnd("|".ToChar), False)
-                Catch ex As Exception
-                    ' Service not reachable - report it and unlock the window again
-                    logger.Error($"Error contacting service to delete catalogues: {ex.Message}", ex, True, "Error", Nothing)
-                    UnlockGUI()
-                End Try
+                SendRemoveCatalogs(_toDelete.TrimEnd("|".ToChar), False)
             End If
         Else
             MsgBox("No catalogues were selected to delete.", MessageBoxButtons.OK + MessageBoxIcon.Information)

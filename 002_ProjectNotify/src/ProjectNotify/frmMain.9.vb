@@ -448,12 +448,8 @@ Partial Public Class frmMain
             tries += 1
         End While
 
-        Try
-            XmlDocument.Load(filename)
-        Catch ex As Exception
-            ' The caller reports the cause.
-            Throw
-        End Try
+        ' A file that cannot be loaded throws here; the caller reports the cause.
+        XmlDocument.Load(filename)
 
         Return XmlDocument
 
