@@ -21,7 +21,6 @@ Public Class Form1
 	End Sub
 
 	Private Sub BackgroundWorker1_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
-		Dim customerclient As System.Net.WebClient
 		Dim urlAddress As String = "https://www.lanlevel.example/downloads/software/ProjectNotify.msi"
 		Dim localFile As String = "ProjectNotify.msi"
 
@@ -33,9 +32,8 @@ Public Class Form1
             urlAddress = "https://www.lanlevel.example/downloads/software/Beta/ProjectNotify.msi"
         End If
 
-        customerclient = New System.Net.WebClient()
-        Using customerclient
-            customerclient.DownloadFile(New Uri(urlAddress), IO.Path.GetTempPath() & "\" & localFile)
+        Using client As New System.Net.WebClient()
+            client.DownloadFile(New Uri(urlAddress), IO.Path.GetTempPath() & "\" & localFile)
         End Using
         System.Windows.Forms.Application.DoEvents()
 	End Sub
@@ -46,11 +44,11 @@ Public Class Form1
 			System.Windows.Forms.Application.Exit()
 			Return
 		End If
-		Dim updateRealm As New Process()
-		updateRealm.StartInfo.FileName = "msiexec.exe"
-		updateRealm.StartInfo.Arguments = "/fvomus """ & IO.Path.GetTempPath() & "\ProjectNotify.msi"" REINSTALL=ALL REINSTALLMODE=vomus MSIENFORCEUPGRADECOMPONENTRULES=1"
-		updateRealm.Start()
-		updateRealm.Close()
+		Dim installer As New Process()
+		installer.StartInfo.FileName = "msiexec.exe"
+		installer.StartInfo.Arguments = "/fvomus """ & IO.Path.GetTempPath() & "\ProjectNotify.msi"" REINSTALL=ALL REINSTALLMODE=vomus MSIENFORCEUPGRADECOMPONENTRULES=1"
+		installer.Start()
+		installer.Close()
 		System.Windows.Forms.Application.Exit()
 	End Sub
 End Class
