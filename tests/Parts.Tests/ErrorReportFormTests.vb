@@ -75,19 +75,13 @@ Public Class ErrorReportFormTests
         Dim before As New HashSet(Of String)(Directory.GetFiles(logs))
         Application.DoEvents() ' the forms this process closed leave the screen, so only the example's dialog is found
         Using p As Process = StandIns.Start("mono", "ErrorReportExample.exe", TestContext.CurrentContext.TestDirectory, "MONO_IOMAP", "all")
-            Press("Error", key)
-            If box IsNot Nothing Then Press(box, "Return")
+            StandIns.Press("Error", key)
+            If box IsNot Nothing Then StandIns.Press(box, "Return")
             If Not p.WaitForExit(30000) Then p.Kill() : p.WaitForExit()
             Assert.That(p.ExitCode, [Is].EqualTo(1))
         End Using
         Return Directory.GetFiles(logs).Where(Function(f) Not before.Contains(f)).ToArray()
     End Function
-
-    Shared Sub Press(title As String, key As String)
-        Using p As Process = StandIns.Start("timeout", "30 xdotool search --sync --onlyvisible --name ^" & title & "$ sleep 0.5 windowfocus --sync %1 key " & key, ".")
-            p.WaitForExit()
-        End Using
-    End Sub
 
     <Test>
     Public Sub DontSend_WritesTheLogAndExits()

@@ -49,7 +49,7 @@ Public Class PnupdateTests
         ' The way to the web host is down.
         Dim proxy As String = "http://127.0.0.1:" & FreePort()
         Using p As Process = StandIns.Start("mono", "pnupdate.exe", TestContext.CurrentContext.TestDirectory, "MSIEXEC_LOG", log, "TMPDIR", StandIns.NewFolder(), "MONO_IOMAP", "all", "http_proxy", proxy, "https_proxy", proxy)
-            ErrorReportFormTests.Press("pnupdate", "Return")
+            StandIns.Press("pnupdate", "Return")
             Assert.That(p.WaitForExit(60000), "pnupdate.exe exits once its message is answered")
         End Using
         Assert.That(DialogWatcher.WaitFor(Function() File.Exists(log), 5), [Is].False, "msiexec was started")

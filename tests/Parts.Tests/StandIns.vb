@@ -28,6 +28,13 @@ Public Class StandIns
         Return Process.Start(info)
     End Function
 
+    ''' <summary>Presses key in the visible window titled title, once it shows.</summary>
+    Public Shared Sub Press(title As String, key As String)
+        Using p As Process = Start("timeout", "30 xdotool search --sync --onlyvisible --name ^" & title & "$ sleep 0.5 windowfocus --sync %1 key " & key, ".")
+            p.WaitForExit()
+        End Using
+    End Sub
+
     Public Shared Function NewFolder() As String
         NewFolder = Path.Combine(Path.GetTempPath(), "parts-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(NewFolder)
