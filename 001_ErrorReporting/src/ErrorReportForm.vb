@@ -84,7 +84,7 @@ Public Class ErrorReportForm
         MFGSupportFiles = ReadINI(PSSymbols, "MfgSupportFiles", "PATH", "")
         Symbols = ReadINI(PSSymbols, "SyladsSymbols", "PATH", "")
 
-        Dim mac As System.Net.NetworkInformation.NetworkInterface() = System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
+        Dim interfaces As System.Net.NetworkInformation.NetworkInterface() = System.Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
         Dim rk As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\LanleVel\Registration")
 
         Dim ReportList As New ArrayList
@@ -93,15 +93,15 @@ Public Class ErrorReportForm
         ReportList.Add("Product:" & productcode)
         ReportList.Add("Error Message:" & getmethod & " in " & getfile & " at line " & getline)
         ReportList.Add("HW ID:" & "hw id")
-        ReportList.Add("MAC:" & mac(0).GetPhysicalAddress().ToString)
-        ReportList.Add("Windows Ver:" & My.Computer.Info.OSFullName.ToString)
+        ReportList.Add("MAC:" & interfaces(0).GetPhysicalAddress().ToString)
+        ReportList.Add("Windows Ver:" & My.Computer.Info.OSFullName)
         ReportList.Add("64-Bit:" & Environment.Is64BitOperatingSystem.ToString)
         ReportList.Add("NET Ver:" & Environment.Version.ToString)
         ReportList.Add("Memory:" & My.Computer.Info.TotalPhysicalMemory.ToString)
-        ReportList.Add("Username:" & System.Environment.UserName.ToString)
-        ReportList.Add("System:" & System.Environment.MachineName.ToString)
+        ReportList.Add("Username:" & System.Environment.UserName)
+        ReportList.Add("System:" & System.Environment.MachineName)
         ReportList.Add("Language:" & My.Computer.Info.InstalledUICulture.ToString)
-        ReportList.Add("My Docs:" & System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments).ToString)
+        ReportList.Add("My Docs:" & System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments))
         ReportList.Add("PSCatalogsInstalled:" & PSCatalogsInstalled)
         ReportList.Add("PSSymbolsInstalled:" & PSSymbolsInstalled)
         ReportList.Add("MFGSupportFiles:" & MFGSupportFiles)
@@ -159,18 +159,18 @@ Public Class ErrorReportForm
         Dim logname As String
         Dim logpath As String = Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData)
 
-        Dim logfile As String = logpath & "\LanleVel\Logs\" & productcode
+        Dim logfolder As String = logpath & "\LanleVel\Logs\" & productcode
 
         ' The parts are not zero-padded, so minute 7 gives "7" and names do not sort by time. Now
         ' is read six times, so a second boundary between reads can mix values. A second save
         ' within the same second overwrites the file.
         logname = DateTime.Now.Year & "-" & DateTime.Now.Month & "-" & DateTime.Now.Day & "-" & DateTime.Now.Hour & "-" & DateTime.Now.Minute & "-" & DateTime.Now.Second & ".log"
 
-        If Not (System.IO.Directory.Exists(logfile)) Then
-            System.IO.Directory.CreateDirectory(logfile)
+        If Not (System.IO.Directory.Exists(logfolder)) Then
+            System.IO.Directory.CreateDirectory(logfolder)
         End If
 
-        My.Computer.FileSystem.WriteAllText(logfile & "\" & logname, TextBox1.Text, False)
+        My.Computer.FileSystem.WriteAllText(logfolder & "\" & logname, TextBox1.Text, False)
 
         ' Lets the form repaint before SendLog blocks on the network request.
         System.Windows.Forms.Application.DoEvents()
@@ -215,22 +215,20 @@ Public Class ErrorReportForm
     End Function
 
     Public Function PHP(ByVal url As String, ByVal method As String, ByVal data As String)
-        Dim server As WebRequest
+        Dim request As WebRequest
         Dim dataStream As Stream = Nothing
         Dim webresp As WebResponse = Nothing
         Dim bytearray As Byte()
-        Dim Webdata As String
         Try
-            server = WebRequest.Create(url)
-            server.Method = method
-            Webdata = data
-            bytearray = Encoding.UTF8.GetBytes(Webdata)
-            server.ContentType = "application/x-www-form-urlencoded"
-            server.ContentLength = bytearray.Length
-            dataStream = server.GetRequestStream()
+            request = WebRequest.Create(url)
+            request.Method = method
+            bytearray = Encoding.UTF8.GetBytes(data)
+            request.ContentType = "application/x-www-form-urlencoded"
+            request.ContentLength = bytearray.Length
+            dataStream = request.GetRequestStream()
             dataStream.Write(bytearray, 0, bytearray.Length)
             dataStream.Close()
-            webresp = server.GetResponse()
+            webresp = request.GetResponse()
             dataStream = webresp.GetResponseStream()
             Dim reader As New StreamReader(dataStream)
             Dim webtxt As String = reader.ReadToEnd
