@@ -20,7 +20,7 @@ Imports System.Drawing.Text
 Imports C1.Win.C1FlexGrid
 Imports System.Windows.Forms
 Imports C1.Win.C1Themes
-Imports C1.Win.C1TileControl
+Imports C1.Win.C1Tile
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports Newtonsoft.Json
 Imports C1.Framework
@@ -111,10 +111,10 @@ Public Class CallbackHandler
             If (frmMain.IsDisposed) Then
                 Return
             End If
-            Dim storeDS As New DataSet
-            storeDS.ReadXmlSchema(New StringReader(result_schema))
-            storeDS.ReadXml(New StringReader(result))
-            frmMain.ReadStatus(storeDS.Tables(0))
+            Dim statusDS As New DataSet
+            statusDS.ReadXmlSchema(New StringReader(result_schema))
+            statusDS.ReadXml(New StringReader(result))
+            frmMain.ReadStatus(statusDS.Tables(0))
         Catch ex As Exception
             logger.Error(ex.ToString, ex, True)
         End Try
@@ -274,7 +274,7 @@ Public Class CallbackHandler
             If ds.status.Rows.Count = 0 Then
                 Return
             End If
-            Dim queryDownloads() = ds.status.Select(String.Format("CAT_ID='{0}' And ENT_ID='{1}'", catid.ToString, entid.ToString))
+            Dim queryDownloads() = ds.status.Select(String.Format("CAT_ID='{0}' And ENT_ID='{1}'", catid, entid))
             If queryDownloads.Count = 0 Then
                 Return
             End If
@@ -291,14 +291,14 @@ Public Class CallbackHandler
                     End If
                     If frmMain.loadingStatus IsNot Nothing Then
                         'Create the status text, include download speed if available
-                        Dim statusText As String = String.Format("Downloading {1} ({0}%)", progress.ToString, thisRow("CAT_NAME"))
+                        Dim statusText As String = String.Format("Downloading {1} ({0}%)", progress, thisRow("CAT_NAME"))
                         If Not String.IsNullOrEmpty(downloadspeed) AndAlso downloadspeed <> " kbps" Then
                             statusText &= String.Format(" - {0}", downloadspeed)
                         End If
                         frmMain.loadingStatus.Text = statusText
                     End If
                     If frmMain.lblStatus.Visible Then
-                        frmMain.lblStatus.Text = (String.Format("Downloading... {0}%", progress.ToString))
+                        frmMain.lblStatus.Text = (String.Format("Downloading... {0}%", progress))
                     End If
                 End If
             End If
@@ -437,7 +437,7 @@ Public Class CallbackHandler
                 If catid = "0" And func <> "Downloaded" Then
                     frmMain.lblStatus.Text = String.Format("{0}: {1} - {4} ({2}/{3})", func, queryDownloads(0)("CAT_NAME"), completeddownloads, totaldownloads, filename)
                 Else
-                    frmMain.lblStatus.Text = String.Format("{0}: {1} ({2}/{3})", func, queryDownloads(0)("CAT_NAME"), completeddownloads, totaldownloads, filename)
+                    frmMain.lblStatus.Text = String.Format("{0}: {1} ({2}/{3})", func, queryDownloads(0)("CAT_NAME"), completeddownloads, totaldownloads)
                 End If
             End If
             frmMain.AppendStatus(frmMain.lblStatus.Text, EventLogEntryType.Information)
@@ -516,10 +516,9 @@ Public Class CallbackHandler
             If data = "" Then Return
 
             isLoggedIn = True
-            Dim userid As String = data.Split(StringExt.ToChar("|"))(0)
-            Dim username As String = data.Split(StringExt.ToChar("|"))(1)
-            Dim pubusr As String = data.Split(StringExt.ToChar("|"))(2)
-            Dim dbname As String = data.Split(StringExt.ToChar("|"))(3)
+            Dim firstName As String = data.Split(StringExt.ToChar("|"))(1)
+            Dim lastName As String = data.Split(StringExt.ToChar("|"))(2)
+            Dim email As String = data.Split(StringExt.ToChar("|"))(3)
             Dim userimage As String = data.Split(StringExt.ToChar("|"))(4)
 
             ' Get the notifications from the login response
@@ -533,7 +532,7 @@ Public Class CallbackHandler
             ' hide login, show logout
             frmMain.ribLogin.Visible = False
             frmMain.ribLogout.Visible = True
-            frmMain.ribPMAccess.Text = username
+            frmMain.ribPMAccess.Text = firstName
             If Not userimage = "" Then
                 img1 = ImageUtil.CreateCircularImageCutout(ImageUtil.Base64ToImage(userimage))
                 smallImg1 = ImageUtil.ShrinkImage(img1)
@@ -547,13 +546,13 @@ Public Class CallbackHandler
             frmMain.ribLogout.IconSet.Add(New C1BitmapIcon(Nothing, New Size(32, 32), Color.Transparent, img1))
             frmMain.ribLogout.IconSet.Add(New C1BitmapIcon(Nothing, New Size(16, 16), Color.Transparent, smallImg1))
 
-            frmMain.ribPMAccess.LoadUserProfile("Notify", username & " " & pubusr, dbname, img1)
+            frmMain.ribPMAccess.LoadUserProfile("Notify", firstName & " " & lastName, email, img1)
 
             ' Load notifications from the JSON data received at login
             frmMain.AppendStatus(String.Format("Loading notifications from login: {0}", notificationsJson), EventLogEntryType.Information)
             frmMain.ribNotifications.LoadNotifications(notificationsJson)
             frmMain.UnlockGUI()
-            frmMain.AppendStatus(String.Format("Login completed successfully for {0} {1}", username, pubusr), EventLogEntryType.Information)
+            frmMain.AppendStatus(String.Format("Login completed successfully for {0} {1}", firstName, lastName), EventLogEntryType.Information)
         Catch ex As Exception
             frmMain.AppendStatus(String.Format("Error during login completion: {0}", ex.Message), EventLogEntryType.Information)
             logger.Error(String.Format("Error in LoginComplete callback: {0}", ex.Message), ex, True)

@@ -303,7 +303,7 @@ Module Globals
                         ' Releases are downloaded in ascending version order; the last one gives
                         ' the version shown and used for the shortcuts.
                         Dim orderedreleases = From x In ui.ReleasesToApply Order By x.Version
-                        Dim latestversion = (From x In ui.ReleasesToApply Order By x.Version).Last()
+                        Dim latestversion = orderedreleases.Last()
                         Dim currentversion = ui.CurrentlyInstalledVersion
                         Dim updateform As New frmUpgrade
                         With updateform

@@ -47,21 +47,21 @@ Partial Public Class frmMain
             For Each ribButt As RibbonButton In btn
                 s = ribButt.Name + "32" + fixIn
                 b = ribButt.Name + "16" + fixIn
-                Dim small As Image = My.Resources.ResourceManager.GetObject(s)
-                Dim large As Image = My.Resources.ResourceManager.GetObject(b)
+                Dim icon32 As Image = My.Resources.ResourceManager.GetObject(s)
+                Dim icon16 As Image = My.Resources.ResourceManager.GetObject(b)
 
-                DirectCast(ribButt, RibbonIconItem).IconSet.Clear()
+                ribButt.IconSet.Clear()
                 ' When both resources are missing, the icon set stays empty after the Clear above.
-                If small Is Nothing And large Is Nothing Then
+                If icon32 Is Nothing And icon16 Is Nothing Then
                 Else
-                    DirectCast(ribButt, RibbonIconItem).IconSet.Add(New C1BitmapIcon(Nothing, New Size(32, 32), Color.Transparent, small))
-                    DirectCast(ribButt, RibbonIconItem).IconSet.Add(New C1BitmapIcon(Nothing, New Size(16, 16), Color.Transparent, large))
+                    ribButt.IconSet.Add(New C1BitmapIcon(Nothing, New Size(32, 32), Color.Transparent, icon32))
+                    ribButt.IconSet.Add(New C1BitmapIcon(Nothing, New Size(16, 16), Color.Transparent, icon16))
                 End If
             Next
 
-            DirectCast(ribAbout, RibbonIconItem).IconSet.Clear()
-            DirectCast(ribAbout, RibbonIconItem).IconSet.Add(New C1BitmapIcon(Nothing, New Size(32, 32), Color.Transparent, My.Resources.Notify))
-            DirectCast(ribAbout, RibbonIconItem).IconSet.Add(New C1BitmapIcon(Nothing, New Size(16, 16), Color.Transparent, My.Resources.Notify))
+            ribAbout.IconSet.Clear()
+            ribAbout.IconSet.Add(New C1BitmapIcon(Nothing, New Size(32, 32), Color.Transparent, My.Resources.Notify))
+            ribAbout.IconSet.Add(New C1BitmapIcon(Nothing, New Size(16, 16), Color.Transparent, My.Resources.Notify))
 
             If _darkMode Then
                 picNotes.Image = My.Resources.ribLicense32W
@@ -110,15 +110,15 @@ Partial Public Class frmMain
             ' This must stay after the loop, which has already set these three buttons from their
             ' fixIn resources; this block overwrites them with white or black recolored icons.
             ' Minimize and Expand build both sizes from the 16 pixel resource.
-            DirectCast(MinimizeRibbonButton, RibbonIconItem).IconSet.Clear()
-            DirectCast(MinimizeRibbonButton, RibbonIconItem).IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(32, 32), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.MinimizeRibbonButton16W, _color)))
-            DirectCast(MinimizeRibbonButton, RibbonIconItem).IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(16, 16), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.MinimizeRibbonButton16W, _color)))
-            DirectCast(ExpandRibbonButton, RibbonIconItem).IconSet.Clear()
-            DirectCast(ExpandRibbonButton, RibbonIconItem).IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(32, 32), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.ExpandRibbonButton16W, _color)))
-            DirectCast(ExpandRibbonButton, RibbonIconItem).IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(16, 16), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.ExpandRibbonButton16W, _color)))
-            DirectCast(ribExit, RibbonIconItem).IconSet.Clear()
-            DirectCast(ribExit, RibbonIconItem).IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(32, 32), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.ribExit32W, _color)))
-            DirectCast(ribExit, RibbonIconItem).IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(16, 16), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.ribExit16W, _color)))
+            MinimizeRibbonButton.IconSet.Clear()
+            MinimizeRibbonButton.IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(32, 32), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.MinimizeRibbonButton16W, _color)))
+            MinimizeRibbonButton.IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(16, 16), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.MinimizeRibbonButton16W, _color)))
+            ExpandRibbonButton.IconSet.Clear()
+            ExpandRibbonButton.IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(32, 32), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.ExpandRibbonButton16W, _color)))
+            ExpandRibbonButton.IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(16, 16), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.ExpandRibbonButton16W, _color)))
+            ribExit.IconSet.Clear()
+            ribExit.IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(32, 32), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.ribExit32W, _color)))
+            ribExit.IconSet.Add(New C1BitmapIcon(Nothing, New System.Drawing.Size(16, 16), Color.Transparent, Images.ImageUtil.RecolorIcon(My.Resources.ribExit16W, _color)))
 
         Catch ex As Exception
             ' Any icons assigned before a failure stay in place.
@@ -168,7 +168,7 @@ Partial Public Class frmMain
                             Dim itm As Row = .Rows(r)
 
                             If Not itm.IsNode Then
-                                Dim _entname As String = itm("CAT_NAME").ToString
+                                Dim _catname As String = itm("CAT_NAME").ToString
                                 Dim _catid As String = itm("CAT_ID").ToString
                                 Dim _entid As String = itm("ENT_ID").ToString
                                 ' Rows with an empty CAT_ID are left out of the request.
@@ -176,7 +176,7 @@ Partial Public Class frmMain
                                     ' Each record is "ENT_ID;CAT_ID;CAT_NAME" and records are
                                     ' joined by '|', e.g. "12;345;Chairs|12;346;Desks" once the
                                     ' trailing separator is trimmed.
-                                    _toDelete &= $"{_entid};{_catid};{_entname}|"
+                                    _toDelete &= $"{_entid};{_catid};{_catname}|"
                                 End If
                             End If
 
@@ -234,10 +234,10 @@ Partial Public Class frmMain
         For Each dr As DataRow In ds.cat_local.Select(String.Format("ENT_ID={0}", entid))
 
 
-            Dim _entname As String = dr("CAT_NAME").ToString
+            Dim _catname As String = dr("CAT_NAME").ToString
             Dim _catid As String = dr("CAT_ID").ToString
             If _catid <> "" Then
-                _toDelete &= $"{entid};{_catid};{_entname}|"
+                _toDelete &= $"{entid};{_catid};{_catname}|"
             End If
 
         Next
@@ -530,23 +530,23 @@ Partial Public Class frmMain
         Dim _status As String = rowView.Row("status").ToString
         ' ENT_NAME must be non-empty, because Substring(0, 1) throws on an empty string. The first
         ' character picks the tile group, e.g. "Acme" goes to group "A".
-        Dim _index As String = rowView.Row("ENT_NAME").ToString.Substring(0, 1)
+        Dim _group As String = rowView.Row("ENT_NAME").ToString.Substring(0, 1)
 
         Dim _rows() As DataRow = ds.status.Select(String.Format("ENT_ID={0} AND CAT_ID={1}", _entid, _catid))
         ' Only while grouping by installed does the tile sit in "Installed": the tile of an
         ' enterprise with something installed, whatever the row's status (a legacy row reads "Not
         ' Installed").
         If ribGroupByInstalled.Pressed AndAlso tcBasic.Groups("Installed").Tiles(_entid) IsNot Nothing Then
-            _index = "Installed"
+            _group = "Installed"
         Else
             Dim dummy As Integer = Nothing
             ' Names starting with a digit share the "0-9" group, e.g. "3Form" goes to "0-9".
-            If Integer.TryParse(_index, dummy) Then
-                _index = "0-9"
+            If Integer.TryParse(_group, dummy) Then
+                _group = "0-9"
             End If
         End If
 
-        With tcBasic.Groups(_index).Tiles(_entid)
+        With tcBasic.Groups(_group).Tiles(_entid)
             Dim local_cats As Integer = .IntValue4
             Dim local_prods As Integer = .IntValue2
             ' Select returns an array, so deleting rows inside this loop does not disturb the

@@ -72,7 +72,7 @@ Partial Public Class frmMain
                 ' ReliableSession setter) fails here, inside the Try, not the whole method.
                 Dim binding = (Function() New WSDualHttpBinding(WSDualHttpSecurityMode.None) With {
                     .ClientBaseAddress = New Uri($"http://{My.Computer.Name}:{My.Settings.client_port}/clp/client"),
-                    .MaxReceivedMessageSize = 2147483647, ' Maximum int value
+                    .MaxReceivedMessageSize = Integer.MaxValue,
                     .ReceiveTimeout = TimeSpan.FromMinutes(10), ' Long timeout for large categories
                     .SendTimeout = TimeSpan.FromMinutes(5),
                     .OpenTimeout = TimeSpan.FromMinutes(2),

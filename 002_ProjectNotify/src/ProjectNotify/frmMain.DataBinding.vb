@@ -21,10 +21,10 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub FormatCells(ByRef mygrid As C1.Win.C1FlexGrid.C1FlexGrid, ByRef e As C1.Win.C1FlexGrid.OwnerDrawCellEventArgs)
-            Dim placeholder As String
+            Dim colName As String
 
-            placeholder = mygrid.Cols(e.Col).Name
-            Select Case placeholder
+            colName = mygrid.Cols(e.Col).Name
+            Select Case colName
                 Case "status"
                     ' The selected row's status text is forced to white. The per-status colours
                     ' below apply only to unselected rows.
@@ -33,9 +33,9 @@ Partial Public Class frmMain
                         newStyle.ForeColor = Color.White
                         e.Style = newStyle
                     End If
-                    Dim placeholder2 As String
-                    placeholder2 = mygrid.Cols(e.Col).Item(e.Row).ToString
-                    Select Case placeholder2
+                    Dim statusText As String
+                    statusText = mygrid.Cols(e.Col).Item(e.Row).ToString
+                    Select Case statusText
                         Case "Installed"
                             If mygrid.RowSel <> e.Row Then
                                 Dim newStyle = mygrid.Styles.Add("InstalledStyle")
@@ -57,7 +57,7 @@ Partial Public Class frmMain
                     End Select
             End Select
 
-            Select Case placeholder
+            Select Case colName
                 Case "CAT_CODE"
                     If e.Row <> 0 Then 'not header row
                         ' A catalog code of 0 is shown as blank. DrawCell plus Handled stops the
@@ -122,9 +122,9 @@ Partial Public Class frmMain
         'we can't override enterprise names at the data point or they'll get messed up by the filter
         'so we have to override as late as possible
 
-        Dim placeholder As String
-        placeholder = fgAdvanced.Cols(e.Col).Name
-        Select Case placeholder
+        Dim colName As String
+        colName = fgAdvanced.Cols(e.Col).Name
+        Select Case colName
             Case "CAT_NAME"
                 If e.Row <> 0 Then 'not header row
                     Dim _id As Integer = 0
@@ -210,9 +210,9 @@ Partial Public Class frmMain
         'we can't override enterprise names at the data point or they'll get messed up by the filter
         'so we have to override as late as possible
 
-        Dim placeholder As String
-        placeholder = fgLegacy.Cols(e.Col).Name
-        Select Case placeholder
+        Dim colName As String
+        colName = fgLegacy.Cols(e.Col).Name
+        Select Case colName
             Case "CAT_NAME"
                 If e.Row <> 0 Then 'not header row
                     Dim _id As Integer = 0
@@ -239,7 +239,7 @@ Partial Public Class frmMain
 
         ' This is a separate Select so that a CAT_NAME cell gets both the enterprise-name pass
         ' above and the test styling below.
-        Select Case placeholder
+        Select Case colName
             Case "DISABLE"
                 If e.Row <> 0 Then 'not header row
                     If e.Text = "2" Then

@@ -40,16 +40,16 @@ Partial Public Class frmMain
                     .Enabled = False
                 Else
                     .LinkColor = myAccentColor
-                    AddHandler .Click, AddressOf ScrollAlph
+                    AddHandler .Click, AddressOf ScrollToLetter
                 End If
             End With
             C1SplitterPanel1.Controls.Add(linkLabel)
-            ' Layout is rerun after every Add. Labels stay hidden until Panel1_Resize places them,
+            ' Layout is rerun after every Add. Labels stay hidden until LayoutLetterLinks places them,
             ' so none shows at its default location.
-            Panel1_Resize(Nothing, Nothing)
+            LayoutLetterLinks(Nothing, Nothing)
         Next
     End Sub
-    Private Sub Panel1_Resize(sender As Object, e As EventArgs)
+    Private Sub LayoutLetterLinks(sender As Object, e As EventArgs)
         Dim lastLabel As New Point(20, 10)
 
         ' Every control is cast to LinkLabel, so the panel must hold only the letter labels. That
@@ -66,15 +66,15 @@ Partial Public Class frmMain
             ctrl.Visible = True
         Next
     End Sub
-    Private Sub ScrollAlph(sender As Object, e As EventArgs)
-        Dim lbl1 As LinkLabel = DirectCast(sender, LinkLabel)
-        AppendStatus("Scrolling to " & lbl1.Text, EventLogEntryType.Information)
+    Private Sub ScrollToLetter(sender As Object, e As EventArgs)
+        Dim letterLink As LinkLabel = DirectCast(sender, LinkLabel)
+        AppendStatus("Scrolling to " & letterLink.Text, EventLogEntryType.Information)
         If C1DockingTab1.SelectedTab Is tabBasic Then
-            For Each GR As C1.Win.C1Tile.Group In tcBasic.Groups
+            For Each group As C1.Win.C1Tile.Group In tcBasic.Groups
                 ' Every group whose text equals the letter, in either case, is scrolled to, with no
                 ' early exit, so the last match ends up in view.
-                If String.Equals(GR.Text, lbl1.Text, StringComparison.OrdinalIgnoreCase) Then
-                    tcBasic.ScrollToGroup(GR, True)
+                If String.Equals(group.Text, letterLink.Text, StringComparison.OrdinalIgnoreCase) Then
+                    tcBasic.ScrollToGroup(group, True)
                 End If
             Next
         ElseIf C1DockingTab1.SelectedTab Is tabAdvanced Then
@@ -87,7 +87,7 @@ Partial Public Class frmMain
                     ' name to match. The comparison ignores case, as LoadAlphabet does, and
                     ' Substring throws if ENT_NAME is empty.
                     If Not r.IsNode Then
-                        If String.Equals(r("ENT_NAME").ToString.Substring(0, 1), lbl1.Text, StringComparison.OrdinalIgnoreCase) Then
+                        If String.Equals(r("ENT_NAME").ToString.Substring(0, 1), letterLink.Text, StringComparison.OrdinalIgnoreCase) Then
                             ' Selects the group holding the first matching row, not the data row
                             ' itself.
                             r.Node.Parent.Select()
@@ -104,7 +104,7 @@ Partial Public Class frmMain
                 i += 1
                 If i > 1 Then
                     If Not r.IsNode Then
-                        If String.Equals(r("ENT_NAME").ToString.Substring(0, 1), lbl1.Text, StringComparison.OrdinalIgnoreCase) Then
+                        If String.Equals(r("ENT_NAME").ToString.Substring(0, 1), letterLink.Text, StringComparison.OrdinalIgnoreCase) Then
                             r.Node.Parent.Select()
                             r.Node.Parent.EnsureVisible()
                             Exit For
@@ -149,7 +149,7 @@ Partial Public Class frmMain
 
                 ' Status becomes column 1, right after column 0.
                 .Cols("status").Move(1)
-                .Cols(fgStatus.Cols("downloadspeed").Index).WidthDisplay = 80
+                .Cols("downloadspeed").WidthDisplay = 80
                 .Redraw = True
             End If
         End With
@@ -207,7 +207,7 @@ Partial Public Class frmMain
                 ' Sorting by ENT_NAME before Subtotal is required. Subtotal adds a header row each
                 ' time the grouping value changes between adjacent rows, so the rows of one
                 ' enterprise must be contiguous, and within it the rows of one version or catalog.
-                ' It also puts enterprise groups in name order, which ScrollAlph relies on when it
+                ' It also puts enterprise groups in name order, which ScrollToLetter relies on when it
                 ' stops at the first match.
                 DirectCast(.DataSource, DataTable).DefaultView.Sort = $"{.Cols(i).Name} ASC, {If(My.Settings.group_data_bycat, "CAT_CODE", "VER")} ASC"
                 ' AggregateEnum.None computes nothing, so Subtotal only inserts level 0 headers

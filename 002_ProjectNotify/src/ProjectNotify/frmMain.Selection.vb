@@ -145,11 +145,11 @@ Namespace ProjectNotify
                 Else
                     r = e.Bounds
                     r.Inflate(-2, -2)
-                    Dim smount As Integer = 0
+                    Dim percent As Integer = 0
                     ' Text that doesn't parse leaves the width unchanged, so such a cell draws a
                     ' full-width bar.
-                    If Int32.TryParse(e.Text, smount) Then
-                        r.Width = Convert.ToInt32(r.Width * (smount / 100))
+                    If Int32.TryParse(e.Text, percent) Then
+                        r.Width = Convert.ToInt32(r.Width * (percent / 100))
                     End If
                     e.Graphics.DrawImage(_bmp, r)
                     e.Handled = True
@@ -202,13 +202,13 @@ Namespace ProjectNotify
             r = Rectangle.Empty
             r.Size = _bmp2.Size
             Using g As Graphics = Graphics.FromImage(_bmp2)
-                Dim [in] As LinearGradientBrush = New LinearGradientBrush(r, Color.Transparent, myAccentColor,
+                Dim fadeBrush As LinearGradientBrush = New LinearGradientBrush(r, Color.Transparent, myAccentColor,
                     LinearGradientMode.ForwardDiagonal)
                 Dim blend As ColorBlend = New ColorBlend()
                 blend.Colors = New Color() {Color.Transparent, myAccentColor, Color.Transparent}
                 blend.Positions = New Single() {0.0F, 0.5F, 1.0F}
-                [in].InterpolationColors = blend
-                Using brush As Brush = [in]
+                fadeBrush.InterpolationColors = blend
+                Using brush As Brush = fadeBrush
                     g.FillRectangle(brush, r)
                 End Using
             End Using
@@ -570,7 +570,7 @@ Namespace ProjectNotify
         ''' </summary>
         Private Sub SafeBeginInvoke(action As Action)
             Try
-                If Not (Me Is Nothing) AndAlso Not Me.IsDisposed AndAlso Me.IsHandleCreated Then
+                If Not Me.IsDisposed AndAlso Me.IsHandleCreated Then
                     Me.BeginInvoke(action)
                 End If
             Catch ex As Exception
@@ -581,7 +581,7 @@ Namespace ProjectNotify
 
         Private Sub SafeBeginInvoke(Of T)(action As Action(Of T), param As T)
             Try
-                If Not (Me Is Nothing) AndAlso Not Me.IsDisposed AndAlso Me.IsHandleCreated Then
+                If Not Me.IsDisposed AndAlso Me.IsHandleCreated Then
                     Me.BeginInvoke(action, {param})
                 End If
             Catch ex As Exception
@@ -590,7 +590,7 @@ Namespace ProjectNotify
 
         Private Sub SafeBeginInvoke(Of T1, T2)(action As Action(Of T1, T2), param1 As T1, param2 As T2)
             Try
-                If Not (Me Is Nothing) AndAlso Not Me.IsDisposed AndAlso Me.IsHandleCreated Then
+                If Not Me.IsDisposed AndAlso Me.IsHandleCreated Then
                     Me.BeginInvoke(action, {param1, param2})
                 End If
             Catch ex As Exception

@@ -374,19 +374,19 @@ Partial Public Class frmMain
             ' Each child of the root is an enterprise with name and code attributes, and each of
             ' its children is a catalog with name and date. A missing attribute throws and is
             ' handled below.
-            For Each XmlNode As XmlNode In doc.ChildNodes
+            For Each entNode As XmlNode In doc.ChildNodes
 
-                Dim ename As String = XmlNode.Attributes("name").Value
-                Dim ecode As String = XmlNode.Attributes("code").Value
+                Dim ename As String = entNode.Attributes("name").Value
+                Dim ecode As String = entNode.Attributes("code").Value
                 Dim logo As Image = GetLocalLogo(ecode)
 
                 Dim ls1 As New RibbonListItem
                 Dim b1 As New RibbonButton(ename, logo, logo)
-                AddHandler ls1.Click, AddressOf SwitchtoEventViewer
+                AddHandler ls1.Click, AddressOf ShowRecentlyAddedTab
                 ls1.Items.Add(b1)
                 c1Ribbon1.ApplicationMenu.RightPaneItems.Add(ls1)
 
-                For Each cNode As XmlNode In XmlNode.ChildNodes
+                For Each cNode As XmlNode In entNode.ChildNodes
 
                     Dim catalog As String = cNode.Attributes("name").Value
                     Dim dateAdded As String = cNode.Attributes("date").Value
@@ -415,7 +415,7 @@ Partial Public Class frmMain
 
 
     End Sub
-    Private Sub SwitchtoEventViewer(sender As Object, e As EventArgs)
+    Private Sub ShowRecentlyAddedTab(sender As Object, e As EventArgs)
         C1DockingTab1.SelectedTab = tabRecentlyAdded
     End Sub
 
@@ -438,7 +438,7 @@ Partial Public Class frmMain
     End Function
     Private Function GetXmlDocumentFromFile(ByVal filename As String) As XmlDocument
 
-        Dim XmlDocument As New XmlDocument
+        Dim document As New XmlDocument
 
         ' Polls every 500 ms, at most 10 times, until the file can be opened exclusively; then the
         ' load is tried anyway, so the UI thread never waits longer than 5 seconds.
@@ -449,9 +449,9 @@ Partial Public Class frmMain
         End While
 
         ' A file that cannot be loaded throws here; the caller reports the cause.
-        XmlDocument.Load(filename)
+        document.Load(filename)
 
-        Return XmlDocument
+        Return document
 
     End Function
 
@@ -474,9 +474,9 @@ Partial Public Class frmMain
             End If
             Dim ServerVersion As String = settings("ServerVersion")
 
-            Dim CloudVersion As New Version(ServerVersion)
-            Dim LocalVersion As New Version(MinVersion)
-            Dim VersionCompare As Integer = CloudVersion.CompareTo(LocalVersion)
+            Dim ServiceVersion As New Version(ServerVersion)
+            Dim MinimumVersion As New Version(MinVersion)
+            Dim VersionCompare As Integer = ServiceVersion.CompareTo(MinimumVersion)
 
             If ServerVersion = "" Then
                 MsgBox(String.Format("An error has occured with the CI Library Warehouse service.", MinVersion, ServerVersion), MsgBoxStyle.Exclamation)

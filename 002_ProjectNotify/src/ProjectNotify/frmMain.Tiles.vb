@@ -83,7 +83,7 @@ Partial Public Class frmMain
 
             Dim symbolsFlag As Boolean = Convert.ToBoolean(dr("HasSymbols"))
             Dim hasFiles As Boolean = Convert.ToBoolean(dr("HasFiles"))
-            Dim hasData As Boolean = Convert.ToBoolean(dr("HasLayers"))
+            Dim hasLayers As Boolean = Convert.ToBoolean(dr("HasLayers"))
             Dim hasSymbols As Boolean = Convert.ToBoolean(dr("HasSymbols"))
             Dim hasSwatches As Boolean = Convert.ToBoolean(dr("HasSwatches"))
 
@@ -131,7 +131,7 @@ Partial Public Class frmMain
 
             Dim isEnhanced As Boolean = False
             ' Enhanced requires symbols, materials and layers all at once.
-            If hasSymbols And hasMaterials And hasData Then
+            If hasSymbols And hasMaterials And hasLayers Then
                 isEnhanced = True
             End If
 
@@ -204,7 +204,7 @@ Partial Public Class frmMain
         Dim LTile As C1.Win.C1Tile.Tile
         LTile = CType(sender, C1.Win.C1Tile.Tile)
         LTile.Template = Nothing
-        Dim hasData As Boolean = False
+        Dim isEnhanced As Boolean = False
         Dim hasSymbols As Boolean = False
         ' Text2 is filled only for entities with symbols, and Text4 only for enhanced ones, so the
         ' texts carry those flags here.
@@ -213,20 +213,20 @@ Partial Public Class frmMain
         End If
 
         If LTile.Text4 <> "" Then
-            hasData = True
+            isEnhanced = True
         End If
 
         ' The installed look needs an installed catalog and nothing pending. A tile with only data
         ' installed falls through to the default or pending look.
         If LTile.IntValue2 = 0 And LTile.IntValue1 <> 0 And LTile.IntValue4 = 0 Then
-            LTile.Template = GetTileInstalledTemplate(hasData, hasSymbols)
+            LTile.Template = GetTileInstalledTemplate(isEnhanced, hasSymbols)
         Else
             ' IntValue5 is IntValue2 plus IntValue4, so zero means nothing is pending at all.
             If LTile.IntValue5 = 0 Then
                 'no pending
-                LTile.Template = GetTileTemplate(hasData, hasSymbols)
+                LTile.Template = GetTileTemplate(isEnhanced, hasSymbols)
             Else
-                LTile.Template = GetTilePendingTemplate(hasData, hasSymbols)
+                LTile.Template = GetTilePendingTemplate(isEnhanced, hasSymbols)
             End If
         End If
     End Sub
@@ -434,7 +434,7 @@ Partial Public Class frmMain
     Private Sub downloadLogos(Optional refresh_logos As Boolean = False)
 
         'set TLS 1.2 as default because server no longer accepts older protocols
-        Net.ServicePointManager.SecurityProtocol = 3072 'SecurityProtocolType.Tls12
+        Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
         Using objclient As New WebClient
             Try

@@ -969,7 +969,6 @@ Partial Class frmSettings
     Friend WithEvents C1ThemeController1 As C1.Win.C1Themes.C1ThemeController
     Friend WithEvents C1DockingTab1 As C1.Win.C1Command.C1DockingTab
     Friend WithEvents C1DockingTabPage1 As C1.Win.C1Command.C1DockingTabPage
-    Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents chkEnableSched As System.Windows.Forms.CheckBox

@@ -79,7 +79,7 @@ Public Class frmSettings
 
                 ' Only the trailing separator is dropped, so IDs 12 and 40 become "12|40". No rows
                 ' gives an empty string.
-                ent_exceptions = ent.TrimEnd("|")
+                ent_exceptions = ent.TrimEnd("|"c)
             End If
         End Using
     End Sub
@@ -92,14 +92,14 @@ Public Class frmSettings
     Private Sub C1NumericEdit2_TextChanged(sender As Object, e As EventArgs) Handles C1NumericEdit2.TextChanged
         ' A leading minus resets the value to 0. Setting Text raises this event again, but "0"
         ' fails the test, so it stops there.
-        If C1NumericEdit2.Text.Length > 0 AndAlso C1NumericEdit2.Text(0).ToString = "-" Then
+        If C1NumericEdit2.Text.Length > 0 AndAlso C1NumericEdit2.Text(0) = "-"c Then
             C1NumericEdit2.Text = "0"
             C1NumericEdit2.Value = 0
         End If
     End Sub
 
     Private Sub C1NumericEdit1_TextChanged(sender As Object, e As EventArgs) Handles C1NumericEdit1.TextChanged
-        If C1NumericEdit1.Text.Length > 0 AndAlso C1NumericEdit1.Text(0).ToString = "-" Then
+        If C1NumericEdit1.Text.Length > 0 AndAlso C1NumericEdit1.Text(0) = "-"c Then
             C1NumericEdit1.Text = "0"
             C1NumericEdit1.Value = 0
         End If
