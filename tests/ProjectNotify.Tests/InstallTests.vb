@@ -43,7 +43,7 @@ Public Class InstallTests
         For Each d As Downloader In DownloadManager.Instance.Downloads
             DownloadManager.Instance.RemoveDownload(d)
         Next
-        frmMain.q.Clear()
+        frmMain.installQueue.Clear()
         Machine.Release(frm)
         frm?.Dispose()
         Directory.Delete(work, True)

@@ -8,7 +8,7 @@ Public Class clsScheduler
         Try
             Using ts As TaskService = New TaskService()
                 Dim st = ts.FindTask(taskname, True)
-                If st Is Nothing = True Then Return False
+                If st Is Nothing Then Return False
             End Using
         Catch ex As Exception
             MsgBox(ex.ToString)

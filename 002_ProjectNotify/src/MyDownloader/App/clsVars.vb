@@ -90,7 +90,7 @@ Public Class clsVars
 
             If serverurl.Contains("911") Then
                 Dim srv911 = serverurl.Split(";"c)
-                MsgBox(srv911(1).ToString, MsgBoxStyle.Exclamation, appname)
+                MsgBox(srv911(1), MsgBoxStyle.Exclamation, appname)
                 Environment.Exit(0)
             End If
         Catch ex As Exception
@@ -128,7 +128,6 @@ Public Class clsVars
             NetMode = False
             StdSvrMode = False
             Dim root As String = Path.GetPathRoot(pscat)
-            Dim dryes As Boolean = False
             If root.StartsWith("\\") Then
                 StdMode = False
                 ClientMode = False
@@ -138,7 +137,7 @@ Public Class clsVars
             Else
                 'Get drive info only if the path does not start with \\
                 Dim drive = My.Computer.FileSystem.GetDriveInfo(root)
-                If drive.DriveType.ToString <> "Fixed" Then
+                If drive.DriveType <> IO.DriveType.Fixed Then
                     StdMode = False
                     ClientMode = False
                     SvrMode = False

@@ -42,7 +42,7 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>The installed date of a manufacturer code: [code] Date= of PSCatalogsInstalled.ini or PSSymbolsInstalled.ini.</summary>
-    Public Function GetInstalledDated(ByVal mfgcode As String, ByVal inipath As String) As String
+    Public Function GetInstalledDate(ByVal mfgcode As String, ByVal inipath As String) As String
         Return ReadINI(inipath, mfgcode, "Date", "")
     End Function
 

@@ -25,8 +25,7 @@ Partial Public Class frmMain
 
         For i As Integer = 0 To files.Count - 1
             Dim ddlf As String = files.Item(i).ToString
-            Dim downloadSrc As New ResourceLocation
-            downloadSrc = ResourceLocation.FromURL(String.Format("{0}/{1}", clsVars.serverurl, ddlf.TrimStart("/"c)))
+            Dim downloadSrc As ResourceLocation = ResourceLocation.FromURL(String.Format("{0}/{1}", clsVars.serverurl, ddlf.TrimStart("/"c)))
             downloadSrc.BindProtocolProviderType()
             Dim mirrors() As ResourceLocation = {ResourceLocation.FromURL(String.Format("{0}/{1}", clsVars.serverurl, ddlf.TrimStart("/"c)))}
             Dim target As String = String.Format("{0}\{1}", dlloc, System.IO.Path.GetFileName(ddlf))
@@ -117,7 +116,7 @@ Partial Public Class frmMain
                     Dim addl As String = instlist(dd).ToString
                     If addl <> "" Then
                         Dim d() As String = addl.Split(";"c)
-                        Dim downloadSrc As New ResourceLocation
+                        Dim downloadSrc As ResourceLocation
                         ddlf = d(0)
                         downloadSrc = ResourceLocation.FromURL(ddlf)
                         downloadSrc.BindProtocolProviderType()
@@ -204,7 +203,7 @@ Partial Public Class frmMain
                                 ptstr = " - PART " & part.ToString
                             End If
 
-                            If clsFile.CopyFile(dlfile, dest, CStr(drow.Item("Manufacturer") & ptstr)) Then
+                            If clsFile.CopyFile(dlfile, dest, drow.Item("Manufacturer") & ptstr) Then
                                 frmInstallPopup.ProgressBar1.Value = dlc
                                 bgwrkDataInstall.RunWorkerAsync(dest)
                                 While bgwrkDataInstall.IsBusy = True
@@ -264,16 +263,16 @@ Partial Public Class frmMain
         Me.BringToFront()
 
         If Me.Top < 0 And Me.Left < 0 Then
-            Me.Width = "845"
-            Me.Height = "590"
+            Me.Width = 845
+            Me.Height = 590
             Me.Top = (Screen.PrimaryScreen.WorkingArea.Height - Me.Height) / 2
             Me.Left = (Screen.PrimaryScreen.WorkingArea.Width - Me.Width) / 2
         End If
 
         If lblProgress.Text = "Done: 0%" Or lblProgress.Text = "Done: 100%" Then
-            Dim DateDiff As Long
-            DateDiff = DateAndTime.DateDiff(DateInterval.Minute, refreshtime, DateAndTime.Now)
-            If DateDiff > 5 Then
+            Dim minutesSinceRefresh As Long
+            minutesSinceRefresh = DateAndTime.DateDiff(DateInterval.Minute, refreshtime, DateAndTime.Now)
+            If minutesSinceRefresh > 5 Then
                 Dataload()
             End If
         End If
@@ -322,7 +321,7 @@ Partial Public Class frmMain
             btnPause.Enabled = False
             btnCancel.Enabled = False
 
-            If q.Count > 0 Then q.Clear()
+            If installQueue.Count > 0 Then installQueue.Clear()
             If instlist.Count > 0 Then instlist.Clear()
 
             clsCommon.WriteLog("Cancel Update Process")
@@ -366,9 +365,9 @@ Partial Public Class frmMain
 
             'setup the speedLimit
             MainForm.speedLimit.Parameters.Enabled = frm.chkEnableLimit.Checked
-            MainForm.speedLimit.Parameters.MaxRate = Convert.ToInt32(frm.txtMaxRate.Text) * WM_USER
+            MainForm.speedLimit.Parameters.MaxRate = Convert.ToInt32(frm.txtMaxRate.Text) * 1024
             My.Settings.enablelimit = frm.chkEnableLimit.Checked
-            My.Settings.maxrate = Convert.ToInt32(frm.txtMaxRate.Text) * WM_USER
+            My.Settings.maxrate = Convert.ToInt32(frm.txtMaxRate.Text) * 1024
 
             If frm.txtStartupDelay.Text = "" Then
                 My.Settings.startupdelay = 0
@@ -376,22 +375,22 @@ Partial Public Class frmMain
                 My.Settings.startupdelay = frm.txtStartupDelay.Text
             End If
 
-            Dim OriginalMappedDrives As Boolean = False
+            Dim mappedDrives As Boolean = False
 
             'Enable Mapped Drives
             If frm.chkClientShowMapped.CheckState = CheckState.Checked Then
                 clsCommon.SetRegistryValue("SOFTWARE\Microsoft\Windows\CurrentVersion\Policies\System", "EnableLinkedConnections", "1", True)
 
-                OriginalMappedDrives = True
+                mappedDrives = True
             End If
 
             If frm.chkClientShowMapped.CheckState = CheckState.Unchecked Then
                 clsCommon.SetRegistryValue("SOFTWARE\Microsoft\Windows\CurrentVersion\Policies\System", "EnableLinkedConnections", "0", True)
 
-                OriginalMappedDrives = False
+                mappedDrives = False
             End If
 
-            If OriginalMappedDrives <> frm.enableMappedDrives Then
+            If mappedDrives <> frm.enableMappedDrives Then
                 Dim message = "You will need to restart Windows before this setting takes effect."
                 MsgBox(message, MsgBoxStyle.Information, clsVars.appname)
             End If
@@ -424,16 +423,16 @@ Partial Public Class frmMain
                 dgv = MFGGrid
         End Select
 
-        Dim sandMEXCEL As New SaveFileDialog
-        With sandMEXCEL
+        Dim sfd As New SaveFileDialog
+        With sfd
             .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
             .Filter = "csv files (*.csv)|*.csv|All files (*.*)|*.*"
             .Title = "Save CSV File"
             .FileName = "Downloads.csv"
         End With
 
-        If sandMEXCEL.ShowDialog = DialogResult.OK Then
-            clsFile.subExportDGVToCSV(sandMEXCEL.FileName, dgv, False, ",")
+        If sfd.ShowDialog = DialogResult.OK Then
+            clsFile.subExportDGVToCSV(sfd.FileName, dgv, False, ",")
         End If
     End Sub
 
@@ -504,7 +503,7 @@ Partial Public Class frmMain
 
     Private Sub bgwrkDataInstall_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwrkDataInstall.DoWork
         Dim dlfile As String = CStr(e.Argument)
-        Dim mcname As String = ""
+        Dim rowfilter As String = ""
         Dim psdirmfg As New System.IO.DirectoryInfo(clsVars.psmfg)
 
         Dim myprocess As New System.Diagnostics.Process
@@ -515,24 +514,24 @@ Partial Public Class frmMain
         'INSTALLS CATALOGS
         If dlfile.Contains("_Catalogs.msi") Then
             myprocess.StartInfo.Arguments = " /i " & Chr(34) & dlfile & Chr(34) & " /q INSTALLDIR=" & Chr(34) & clsVars.pscat & Chr(34)
-            mcname = "dllink like '%" & fname & "'"
+            rowfilter = "dllink like '%" & fname & "'"
         End If
 
         'INSTALLS SYMBOLS
         If dlfile.Contains("_Symbols.msi") Then
             myprocess.StartInfo.Arguments = " /i " & Chr(34) & dlfile & Chr(34) & " /q INSTALLDIR=" & Chr(34) & clsVars.pssym & Chr(34) & " DIRPROPERTY2=" & Chr(34) & clsVars.pscat & Chr(34) & " DIRPROPERTY3=" & Chr(34) & psdirmfg.Parent.FullName & Chr(34)
-            mcname = "dllink like '%" & fname & "'"
+            rowfilter = "dllink like '%" & fname & "'"
         End If
 
         'CHECKS TO SEE IF FILE IS A LATER SYMBOLS PART
         For i As Integer = 2 To 10
             If dlfile.Contains(String.Format("Symbols_Part{0}.msi", i)) Then
                 myprocess.StartInfo.Arguments = " /i " & Chr(34) & dlfile & Chr(34) & " /q INSTALLDIR=" & Chr(34) & clsVars.pssym & Chr(34) & " DIRPROPERTY2=" & Chr(34) & clsVars.pscat & Chr(34) & " DIRPROPERTY3=" & Chr(34) & psdirmfg.Parent.FullName & Chr(34)
-                mcname = String.Format("dllink{0} like '%{1}'", i, fname)
+                rowfilter = String.Format("dllink{0} like '%{1}'", i, fname)
             End If
         Next
 
-        bgwrkDataInstall.ReportProgress(0, mcname)
+        bgwrkDataInstall.ReportProgress(0, rowfilter)
 
         clsCommon.WriteLog("Starting Install - " & dlfile)
 
@@ -584,7 +583,7 @@ Partial Public Class frmMain
         If Not clsVars.ClientMode Then
             frmInstallPopup.Hide()
 
-            If MainForm.downloadList1.lvwDownloads.Items.Count = 0 And q.Count = 0 Then
+            If MainForm.downloadList1.lvwDownloads.Items.Count = 0 And installQueue.Count = 0 Then
                 DLFinished()
             End If
         End If

@@ -110,7 +110,7 @@ Partial Public Class frmMain
             'to fix January 24, 2020 40 item download issue
             MainForm.downloadList1.SelectAll()
             MainForm.downloadList1.RemoveSelections()
-            q.Clear()
+            installQueue.Clear()
             frmInstallPopup.lblTitle.Text = "FINISHING DOWNLOADS"
 
             frmInstallPopup.ProgressBar1.Maximum = 1
@@ -263,15 +263,8 @@ Partial Public Class frmMain
 
             If ClientMode = True Then
                 'reads a given location that has been writen to by the server.
-                Dim svrr = My.Settings.Server
-                Dim dates As String
-                dates = svrr & "\Dates.ini"
+                Dim dates As String = My.Settings.Server & "\Dates.ini"
                 Dim numfields As Integer = CInt(ReadINI(dates, "Data", "NUMENTRIES", "0"))
-                Dim ImageList1 As New ImageList
-                With ImageList1
-                    .ColorDepth = ColorDepth.Depth32Bit
-                    .ImageSize = New Size(32, 32)
-                End With
                 Dim mycat As String
 
                 For i = 1 To numfields
@@ -296,9 +289,9 @@ Partial Public Class frmMain
                     Dim sym9dlurl As String = ReadINI(dates, mycat, "SymbolsFile9", "")
                     Dim sym10dlurl As String = ReadINI(dates, mycat, "SymbolsFile10", "")
 
-                    Dim catinstdate As String = GetInstalledDated(mycat, pscat & "\PSCatalogsInstalled.ini")
+                    Dim catinstdate As String = GetInstalledDate(mycat, pscat & "\PSCatalogsInstalled.ini")
 
-                    Dim syminstdate As String = GetInstalledDated(mycat, pscad & "\PSSymbolsInstalled.ini")
+                    Dim syminstdate As String = GetInstalledDate(mycat, pscad & "\PSSymbolsInstalled.ini")
 
                     Dim catstatus As String = CompareDates(catinstdate, catdate, mfg, "Catalogs")
                     Dim symstatus As String = CompareDates(syminstdate, symdate, symname, "Symbols")
@@ -321,16 +314,11 @@ Partial Public Class frmMain
                 End If
 
                 Dim Oarr() As String
-                Oarr = str.Split(CChar(";"))
-                Dim ImageList1 As New ImageList
-                With ImageList1
-                    .ColorDepth = ColorDepth.Depth32Bit
-                    .ImageSize = New Size(32, 32)
-                End With
+                Oarr = str.Split(";"c)
 
                 If Oarr.Length > 0 Then
                     For x As Integer = 0 To Oarr.Length - 1
-                        Dim myrow() As String = Oarr(x).Split(CChar("|"))
+                        Dim myrow() As String = Oarr(x).Split("|"c)
                         If myrow(0) = "0" Then
 
                             Dim cnew As Boolean = False
@@ -363,8 +351,8 @@ Partial Public Class frmMain
                                 catinstdate = ReadINI(fdates, mycat, "CatalogDate", "")
                                 syminstdate = ReadINI(fdates, mycat, "SymbolsDate", "")
                             Else
-                                catinstdate = GetInstalledDated(mycat, pscat & "\PSCatalogsInstalled.ini")
-                                syminstdate = GetInstalledDated(mycat, pscad & "\PSSymbolsInstalled.ini")
+                                catinstdate = GetInstalledDate(mycat, pscat & "\PSCatalogsInstalled.ini")
+                                syminstdate = GetInstalledDate(mycat, pscad & "\PSSymbolsInstalled.ini")
                             End If
                             Dim catstatus As String = CompareDates(catinstdate, catdate, mfg, "Catalogs")
                             Dim symstatus As String = CompareDates(syminstdate, symdate, symname, "Symbols")
@@ -412,26 +400,21 @@ Partial Public Class frmMain
             End If
 
             Dim OarrSW() As String
-            OarrSW = strSW.Split(CChar(";"))
-            Dim ImageList1 As New ImageList
-            With ImageList1
-                .ColorDepth = ColorDepth.Depth32Bit
-                .ImageSize = New Size(32, 32)
-            End With
+            OarrSW = strSW.Split(";"c)
 
             If OarrSW.Length > 0 Then
 
                 For sw As Integer = 0 To OarrSW.Length - 2
-                    Dim myrow() As String = OarrSW(sw).Split(CChar(","))
+                    Dim myrow() As String = OarrSW(sw).Split(","c)
                     Dim new1 As Boolean = False
-                    Dim SWFriendlyName = CStr(myrow(0))
-                    Dim SWName = CStr(myrow(1))
+                    Dim SWFriendlyName = myrow(0)
+                    Dim SWName = myrow(1)
                     Dim SWVersion = ReadINI(swpointer, SWName, "Version", "")
                     Dim SWInstalled = ReadINI(swpointer, SWName, "Date", "")
-                    Dim SWDate = CStr(myrow(3))
-                    Dim SWFile = CStr(myrow(4))
-                    Dim SWNotes = CStr(myrow(5))
-                    Dim SWStatus = CStr(myrow(6))
+                    Dim SWDate = myrow(3)
+                    Dim SWFile = myrow(4)
+                    Dim SWNotes = myrow(5)
+                    Dim SWStatus = myrow(6)
 
                     Dim SWCompare As String
 

@@ -5,7 +5,7 @@ Namespace MyDownloader.App
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    ' Finished downloads come here, on this form's thread, and go on to the install queue q.
+    ' Finished downloads come here, on this form's thread, and go on to the install queue.
     Private WithEvents dlManager As DownloadManager = DownloadManager.Instance
 
     ' Keeps the list of files of the update that starts in LastDL.txt beside the logs.
@@ -45,7 +45,7 @@ Partial Public Class frmMain
         DownloadManager.Instance.RemoveDownload(e.Downloader)
         If e.Downloader.State = DownloaderState.Ended Then
             clsCommon.WriteLog("Finished Download - " & e.Downloader.LocalFile)
-            If Not clsVars.SvrMode Then q.Enqueue(e.Downloader.LocalFile)
+            If Not clsVars.SvrMode Then installQueue.Enqueue(e.Downloader.LocalFile)
         Else
             clsCommon.WriteErrorLog("Download failed - " & e.Downloader.LocalFile, e.Downloader.LastError.ToString)
         End If
@@ -56,8 +56,8 @@ Partial Public Class frmMain
     ' Hands the next finished download to its installer; with nothing left to download or install the update is finished.
     Private Sub InstallNext()
         If bgwrkDataInstall.IsBusy Or bgwrkSWInstall.IsBusy Then Exit Sub
-        If q.Count > 0 Then
-            Dim dlfile As String = CStr(q.Dequeue())
+        If installQueue.Count > 0 Then
+            Dim dlfile As String = CStr(installQueue.Dequeue())
             If swmaintable.Columns.Contains("File") AndAlso swmaintable.Select(FileFilter("File", dlfile)).Length > 0 Then
                 bgwrkSWInstall.RunWorkerAsync(dlfile)
             Else
@@ -69,8 +69,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub bgwrkDataInstall_Next(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles bgwrkDataInstall.RunWorkerCompleted
-        ' After the other completion handler has looked at q: the next install starts from the message loop.
-        If q.Count > 0 Then BeginInvoke(New MethodInvoker(AddressOf InstallNext))
+        ' After the other completion handler has looked at installQueue: the next install starts from the message loop.
+        If installQueue.Count > 0 Then BeginInvoke(New MethodInvoker(AddressOf InstallNext))
     End Sub
 
     Private Sub bgwrkSWInstall_DoWork(ByVal sender As System.Object, ByVal e As DoWorkEventArgs) Handles bgwrkSWInstall.DoWork

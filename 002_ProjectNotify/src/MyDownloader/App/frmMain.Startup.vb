@@ -14,8 +14,6 @@ Partial Public Class frmMain
 
     Protected Overrides Sub WndProc(ByRef m As Message)
         'WM_QUERYENDSESSION is used to capture when the user tries to shut the computer down
-        Dim msg As New Message 'declare message to catch messages coming in
-        msg.Msg = WM_CANCELMODE 'set message to WM_CANCELMODE
         ' On shutdown, systemShutdown tells FormClosing whether to let the form close: it stays
         ' False only when downloads are active and the user declines to cancel them.
         If m.Msg = WM_QUERYENDSESSION Then ' check what message is coming in
@@ -113,7 +111,7 @@ Partial Public Class frmMain
     End Sub
 
     'hide the form instead of closing it, unless the system is shutting down
-    Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         e.Cancel = True
         Me.WindowState = Windows.Forms.FormWindowState.Minimized
         Me.ShowInTaskbar = False

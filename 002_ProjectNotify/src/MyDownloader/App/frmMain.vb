@@ -91,17 +91,12 @@ Partial Class frmMain
     ''' to its type.
     ''' </summary>
     Public Shared instlist As New ArrayList()
-    Public Shared q As New Queue()
+    Public Shared installQueue As New Queue()
     ''' <summary>
     ''' 17 is WM_QUERYENDSESSION (hex 0x0011), which Windows sends when the user logs off or the
     ''' system shuts down; a window returns nonzero to let the session end.
     ''' </summary>
     Private Shared WM_QUERYENDSESSION As Integer = 17
-    ''' <summary>
-    ''' 31 is WM_CANCELMODE (hex 0x001F), which tells a window to cancel modes such as mouse
-    ''' capture.
-    ''' </summary>
-    Private Shared WM_CANCELMODE As Integer = 31
     Private Shared systemShutdown As Boolean = False
 
     ''' <summary>
