@@ -16,13 +16,11 @@ Public Class clsWeb
             End If
         Loop
         Try
-            Dim p As Net.Sockets.TcpClient
-            p = New Net.Sockets.TcpClient
-            Using p
+            Using p As New Net.Sockets.TcpClient
                 With p
                     .SendTimeout = 5000
                     .ReceiveTimeout = 5000
-                    .Connect(url, "80")
+                    .Connect(url, 80)
                 End With
                 Return True
             End Using
@@ -43,21 +41,21 @@ Public Class clsWeb
             objResponse = objRequest.GetResponse
 
             Using objResponse
-                Dim sr As System.IO.Stream
-                sr = objResponse.GetResponseStream
+                Dim stream As System.IO.Stream
+                stream = objResponse.GetResponseStream
 
-                Dim objDoc As System.IO.StreamReader
-                objDoc = New System.IO.StreamReader(sr)
+                Dim reader As System.IO.StreamReader
+                reader = New System.IO.StreamReader(stream)
 
                 Dim contents As String
-                contents = objDoc.ReadToEnd
+                contents = reader.ReadToEnd
 
                 objResponse.Close()
-                sr.Close()
-                objDoc.Close()
+                stream.Close()
+                reader.Close()
 
-                sr.Dispose()
-                objDoc.Dispose()
+                stream.Dispose()
+                reader.Dispose()
 
                 clsCommon.WriteLog("Done Getting PHP: " & url)
 
@@ -81,12 +79,11 @@ Public Class clsWeb
         If clsVars.isBeta Or clsVars.isBetaLocal Then
             url = "http://www.lanlevel.example/scripts/PNotifyDateBeta.php"
         End If
-        Dim inipath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & "\LanleVel\PMVersions.ini"
         Dim pnpath = My.Application.Info.DirectoryPath & "\pnupdate.exe"
 
         Dim updatedate As String = GetPHP(url)
 
-        Dim storedate As String = clsCommon.ReadINI(inipath, clsVars.appname, "Date", "")
+        Dim storedate As String = clsCommon.ReadINI(clsVars.swpointer, clsVars.appname, "Date", "")
         If storedate = "" Then
             MsgBox("Date is missing from PMVersions.ini. Please reinstall ProjectNotify.")
             Environment.Exit(0)
@@ -113,21 +110,21 @@ Public Class clsWeb
         'Collects title and link of each feed item
         Dim rssarray As New ArrayList
 
-        For Each itemm As SyndicationItem In feed.Items
-            rssarray.Add(If(itemm.Title Is Nothing, "", itemm.Title.Text))
-            rssarray.Add(If(itemm.Links.Count = 0, "", itemm.Links(0).Uri.ToString))
+        For Each item As SyndicationItem In feed.Items
+            rssarray.Add(If(item.Title Is Nothing, "", item.Title.Text))
+            rssarray.Add(If(item.Links.Count = 0, "", item.Links(0).Uri.ToString))
         Next
 
         If rssarray.Count = 0 Then
             Exit Sub
         End If
 
-        Dim oldrss As String
-        oldrss = rssarray(0)
+        Dim latestTitle As String
+        latestTitle = rssarray(0)
 
-        If My.Settings.msgq <> oldrss Then
+        If My.Settings.msgq <> latestTitle Then
             Dim msgpopup As New frmMsgPopup
-            msgpopup.lblRSSTitle.Text = oldrss
+            msgpopup.lblRSSTitle.Text = latestTitle
             Dim result As DialogResult = msgpopup.ShowDialog()
             If result = DialogResult.OK Then
                 Dim link As Uri = Nothing
