@@ -627,7 +627,7 @@ Namespace C1.Win.C1FlexGrid
             Rows = New RowCollection(Me)
             Styles = New CellStyleCollection(Me)
             Tree = New GridTree(Me)
-            Rows.Count = 1
+            Rows.Count = Rows.Fixed
             AutoScroll = True
             DoubleBuffered = True
             SetStyle(ControlStyles.ResizeRedraw Or ControlStyles.Selectable, True)
@@ -651,7 +651,7 @@ Namespace C1.Win.C1FlexGrid
                 End If
                 _selected.Clear()
                 _row = -1
-                Rows.List.RemoveRange(1, Rows.List.Count - 1)
+                Rows.List.RemoveRange(Rows.Fixed, Rows.List.Count - Rows.Fixed)
                 _dirty = True
                 EnsureRows()
             End Set
@@ -675,7 +675,7 @@ Namespace C1.Win.C1FlexGrid
                 Dim old = Rows.List.Where(Function(r) r.View IsNot Nothing).GroupBy(Function(r) r.View.Row).ToDictionary(Function(gr) gr.Key, Function(gr) gr.First())
                 Dim wasSelected = _selected.ToList()
                 _selected.Clear()
-                Rows.List.RemoveRange(1, Rows.List.Count - 1)
+                Rows.List.RemoveRange(Rows.Fixed, Rows.List.Count - Rows.Fixed)
                 For Each drv As DataRowView In _view
                     Dim r As New Row(Me, drv, -1, Nothing)
                     Dim was As Row = Nothing

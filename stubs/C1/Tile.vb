@@ -222,7 +222,7 @@ Namespace C1.Win.C1Tile
 
     Public Class Tile
         Inherits Component
-        Private ReadOnly _texts(5) As String
+        Private ReadOnly _texts(TextSelector.Tag) As String
         Private _checked As Boolean
         Private _image As Image
         Friend Group As Group

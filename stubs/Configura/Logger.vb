@@ -33,10 +33,10 @@ Namespace Configura.Lib
         End Sub
 
         Private Sub Write(level As String, message As String)
-            Dim file As String = GetFileName("")
+            Dim logFile As String = GetFileName("")
             SyncLock _lock
-                Directory.CreateDirectory(Path.GetDirectoryName(file))
-                System.IO.File.AppendAllText(file, String.Format("{0:yyyy-MM-dd HH:mm:ss} [{1}] {2}{3}", Date.Now, level, message, Environment.NewLine))
+                Directory.CreateDirectory(Path.GetDirectoryName(logFile))
+                File.AppendAllText(logFile, String.Format("{0:yyyy-MM-dd HH:mm:ss} [{1}] {2}{3}", Date.Now, level, message, Environment.NewLine))
             End SyncLock
         End Sub
     End Class

@@ -21,7 +21,7 @@ Public Class Log
     Private Shared Function TodayBytes() As Long
         If Not File.Exists(LogFile) Then Return 0
         Dim parts() As String = File.ReadAllText(LogFile).Split(" "c)
-        If parts.Length < 2 OrElse parts(0) <> Today() Then Return 0
+        If parts.Length < 2 OrElse parts(0) <> TodayKey() Then Return 0
         Return CLng(parts(1))
     End Function
 
@@ -29,11 +29,11 @@ Public Class Log
         SyncLock LogFile
             Dim total As Long = TodayBytes() + bytes
             Directory.CreateDirectory(Path.GetDirectoryName(LogFile))
-            File.WriteAllText(LogFile, Today() & " " & total)
+            File.WriteAllText(LogFile, TodayKey() & " " & total)
         End SyncLock
     End Sub
 
-    Private Shared Function Today() As String
+    Private Shared Function TodayKey() As String
         Return Date.Now.ToString("yyyy-MM-dd")
     End Function
 End Class

@@ -452,9 +452,9 @@ Public Class CallbackTests
 
     <Test>
     Public Sub TotalComplete_UnlocksAndLoadsRecentlyAdded()
-        Dim file = Path.Combine(Configura.Lib.PMPointer.GetDataPath(), "RecentlyUpdated.xml")
-        Directory.CreateDirectory(Path.GetDirectoryName(file))
-        IO.File.WriteAllText(file, "<Recent><Enterprise name=""Acme"" code=""ACM""><Catalog name=""Desks"" date=""2026-12-01""/><Catalog name=""Lamps"" date=""2026-12-02""/></Enterprise></Recent>")
+        Dim recent = Path.Combine(Configura.Lib.PMPointer.GetDataPath(), "RecentlyUpdated.xml")
+        Directory.CreateDirectory(Path.GetDirectoryName(recent))
+        File.WriteAllText(recent, "<Recent><Enterprise name=""Acme"" code=""ACM""><Catalog name=""Desks"" date=""2026-12-01""/><Catalog name=""Lamps"" date=""2026-12-02""/></Enterprise></Recent>")
         Try
             Using w As New DialogWatcher()
                 PushData(ServiceData())
@@ -468,8 +468,8 @@ Public Class CallbackTests
             Dim pane = frm.c1Ribbon1.ApplicationMenu.RightPaneItems
             Assert.That(DirectCast(pane(1), C1.Win.Ribbon.RibbonListItem).Items(0).Text, [Is].EqualTo("Acme"))
             ' Another program keeps the file open (released after 30 s): the window waits a while, not until then.
-            IO.File.WriteAllText(file, "<Recent><Enterprise name=""Acme"" code=""ACM""><Catalog name=""Desks"" date=""2026-12-03""/></Enterprise></Recent>")
-            Using w As New DialogWatcher(), held As New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.Read),
+            File.WriteAllText(recent, "<Recent><Enterprise name=""Acme"" code=""ACM""><Catalog name=""Desks"" date=""2026-12-03""/></Enterprise></Recent>")
+            Using w As New DialogWatcher(), held As New FileStream(recent, FileMode.Open, FileAccess.Read, FileShare.Read),
                   release As New Threading.Timer(Sub(x) held.Dispose(), Nothing, 30000, -1)
                 Dim watch = Stopwatch.StartNew()
                 cb.TotalComplete()
@@ -478,7 +478,7 @@ Public Class CallbackTests
             End Using
             Assert.That(frm.fgRecentlyAdded.Rows.Count - 1, [Is].EqualTo(1))
         Finally
-            IO.File.Delete(file)
+            File.Delete(recent)
         End Try
     End Sub
 

@@ -19,7 +19,6 @@ Public Class CommandTests
         Public Settings As New Dictionary(Of String, String)
         Public Saved As Dictionary(Of String, String)
         Public Downloaded As String()
-        Public Deprecation As String = ""
 
         Private Function Done(name As String) As Threading.Tasks.Task
             Calls.Enqueue(name)
@@ -72,7 +71,7 @@ Public Class CommandTests
             Return ""
         End Function
         Public Function CheckDeprecationInfo() As String Implements IDataSync.CheckDeprecationInfo
-            Return Deprecation
+            Return ""
         End Function
         Public Function GetDataAsync() As Threading.Tasks.Task Implements IDataSync.GetDataAsync
             Return Done("GetData")
@@ -117,7 +116,7 @@ Public Class CommandTests
             Return Threading.Tasks.Task.FromResult("")
         End Function
         Public Function CheckDeprecationInfoAsync() As Threading.Tasks.Task(Of String) Implements IDataSync.CheckDeprecationInfoAsync
-            Return Threading.Tasks.Task.FromResult(Deprecation)
+            Return Threading.Tasks.Task.FromResult("")
         End Function
     End Class
 

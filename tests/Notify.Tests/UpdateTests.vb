@@ -22,8 +22,8 @@ Public Class UpdateTests
         home = Path.Combine(root, "home")
         Directory.CreateDirectory(Path.Combine(home, "Desktop"))
         Directory.CreateDirectory(Path.Combine(root, "tmp"))
+        Directory.CreateDirectory(Path.Combine(root, "app-1.0.0"))
         For Each f In ProgramFiles()
-            Directory.CreateDirectory(Path.Combine(root, "app-1.0.0"))
             File.Copy(f, Path.Combine(root, "app-1.0.0", Path.GetFileName(f)))
         Next
         File.Copy(Path.Combine(root, "app-1.0.0", "Notify.exe"), Path.Combine(root, "Notify.exe"))
@@ -71,7 +71,8 @@ Public Class UpdateTests
         Using zip As New ZipArchive(File.Create(package), ZipArchiveMode.Create)
             For Each f In Directory.GetFiles(Path.Combine(root, "app-1.0.0"))
                 Using s = zip.CreateEntry("lib/net48/" & Path.GetFileName(f)).Open()
-                    s.Write(File.ReadAllBytes(f), 0, CInt(New FileInfo(f).Length))
+                    Dim bytes As Byte() = File.ReadAllBytes(f)
+                    s.Write(bytes, 0, bytes.Length)
                 End Using
             Next
         End Using
