@@ -201,11 +201,11 @@ Partial Public Class frmMain
                 retryCount += 1
                 RecordConnectionFailure()
 
-                ' For the first failure, don't immediately run AddRunAs - give service a chance to start
+                ' For the first failure, don't immediately run RunRunAs - give service a chance to start
                 If Not isDataWarehouseRunning() Then
-                    ' Service is not running - only try AddRunAs after a few attempts
+                    ' Service is not running - only try RunRunAs after a few attempts
                     If retryCount = 1 OrElse retryCount Mod 3 = 0 Then
-                        ' Try AddRunAs on first attempt and every 3rd attempt after that
+                        ' Try RunRunAs on first attempt and every 3rd attempt after that
                         If Not RunRunAs() Then
                             CannotConnect(ex)
                             shouldRetry = False

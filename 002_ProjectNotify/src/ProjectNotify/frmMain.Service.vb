@@ -250,9 +250,7 @@ Partial Public Class frmMain
             End If
 
             ' Clean up instance context
-            If instanceContext IsNot Nothing Then
-                instanceContext = Nothing
-            End If
+            instanceContext = Nothing
 
             AppendStatus("Service disconnected successfully", EventLogEntryType.Information)
 

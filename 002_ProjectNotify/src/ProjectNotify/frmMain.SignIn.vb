@@ -34,7 +34,7 @@ Partial Public Class frmMain
             ' The password is encrypted on its own, joined to the user name with a pipe, and the
             ' whole string is encrypted again.
             Dim encryptedcreds As String = crypt.EncryptData(Me.frmLogin.txtUN.Text & "|" & Crypto.EncryptString(Me.frmLogin.txtPW.Text))
-            Dim success As Boolean = Await client.LoginAsync(encryptedcreds)
+            Await client.LoginAsync(encryptedcreds)
 
         Catch cEx As System.ServiceModel.CommunicationObjectAbortedException
             ' This handler comes before the CommunicationException one because the aborted
